@@ -1,0 +1,49 @@
+Partial Class MainExplorer
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CoordinatesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CoordFormatDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CoordFormatDMToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CoordFormatDMSToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents POISmallImagelist As System.Windows.Forms.ImageList
+    Friend WithEvents POILargeImageList As System.Windows.Forms.ImageList
+    Friend WithEvents TreeViewMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ListViewMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RenameFolderCxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenamePOICxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents POIViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents POIViewListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents POIViewDetailsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents POIViewLargeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents POIViewSmallToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents POIViewTilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectAllCxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewFolderCxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyPasteCxSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RemoveFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveFolderCxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OpenInGoogleEarthCxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditPOICxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewPOICxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RemovePOICxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewPOIToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemovePOIToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ImportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ActiveSyncStatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ImportFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportIGoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportIGoCxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportIGoCxSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ActiveSyncImageList As System.Windows.Forms.ImageList
+    Friend WithEvents ExportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BackupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RestoreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
+End Class

@@ -1,0 +1,271 @@
+''' <summary>
+''' Keeps the MainExplorer tree and its TreeFolders table in step with a navigator database, in both
+''' directions.
+''' </summary>
+Public Class iGODBManager
+
+    Private pMX As MainExplorer
+    Private pPoiConverter As POIConverter
+
+    Public Sub New(ByVal MX As MainExplorer)
+        pPoiConverter = New POIConverter
+        pMX = MX
+    End Sub
+
+#Region "Import"
+
+    Public Sub Import(ByVal iGODbFileName As String)
+
+        ' Import touches TreeNodes and can show ConflictDialog, so it runs on the UI thread.
+        ' Invoke blocks until the import has finished.
+        If pMX.InvokeRequired Then
+            pMX.Invoke(New DelegateImport(AddressOf _Import), iGODbFileName)
+        Else
+            _Import(iGODbFileName)
+        End If
+
+    End Sub
+
+    Private Sub _Import(ByVal iGODbFileName As String)
+        Dim pPOISCollection As POIFolders
+        Dim pDoc As New iGODBDocument(iGODbFileName)
+
+        If IsNothing(pDoc) Then
+            Exit Sub
+        End If
+
+        If IsNothing(pDoc.GetTree) Then
+            Exit Sub
+        End If
+
+        pPOISCollection = pDoc.GetTree
+        For Each IFolder As POIFolder In pPOISCollection
+            ImportFolder(IFolder, pMX.iGODBFolderNode)
+        Next
+        pDoc.Close()
+    End Sub
+
+    Private Sub ImportFolder(ByVal Folder As POIFolder, ByVal Parent As TreeNode)
+        Dim pNode As TreeNode
+        Dim pExFolder As POIFolder
+        Dim pMergeFolder As POIFolder
+        Dim pDelFolder As POIFolder
+        Dim pExptFoldersCollec As Hashtable
+        Dim pExisted As Boolean
+        Dim i As Integer
+
+        pNode = SearchSubfolder(Folder.Name, Parent)
+
+        pExptFoldersCollec = pMX.TreeFolders
+
+        ' The folder keyed by this GUID collects deleted POIs. Export skips it, so those POIs are
+        ' never written back.
+        pDelFolder = pExptFoldersCollec(New Guid("{00000000-0000-0000-0000-000000000001}"))
+
+        If IsNothing(pNode) Then
+            ' A folder deleted in the database is not created in the tree. Its POIs go straight to
+            ' the bin.
+            If Folder.DeletedFlag Then
+                For Each IPoi As POI In Folder.POIs
+                    pDelFolder.POIs.Add(IPoi)
+                Next
+                Folder.POIs.Clear()
+            Else
+                ' Inserting at the bin node's index keeps new folders above the bin.
+                pNode = Parent.Nodes.Insert(pMX.iGODBRecBinNode.Index, Folder.Name)
+                ' SearchSubfolder matches on Name, and Tag is the key into TreeFolders.
+                pNode.Name = Folder.Name
+                pNode.Tag = Folder.ID
+                pExisted = False
+                For Each IPoi As POI In Folder.POIs
+                    If IPoi.DeletedFlag Then
+                        pDelFolder.POIs.Add(IPoi)
+                    End If
+                Next
+            End If
+        Else
+            pExisted = True
+            pExFolder = pMX.TreeFolders.Item(pNode.Tag)
+            MergeFolders(pExFolder, Folder)
+        End If
+
+        ' The index only advances when nothing is removed. With flags [T,T,F], index 0 is removed
+        ' twice and one POI remains.
+        i = 0
+        While i < Folder.POIs.Count
+            If Folder.POIs.Item(i).DeletedFlag Then
+                Folder.POIs.RemoveAt(i)
+            Else
+                i = i + 1
+            End If
+        End While
+
+        ' Hashtable.Add throws if Folder.ID is already a key. Subfolders are dropped because
+        ' import only handles one level of folders.
+        If Not pExisted And Not Folder.DeletedFlag Then
+            pMergeFolder = Folder
+            pMergeFolder.Subfolders.Clear()
+            pMX.TreeFolders.Add(Folder.ID, pMergeFolder)
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Returns the last child with that Name, or Nothing if none matches.
+    ''' </summary>
+    Private Function SearchSubfolder(ByVal Name As String, ByVal Parent As TreeNode) As TreeNode
+        Dim pNode As TreeNode
+
+        pNode = Nothing
+
+        For Each ItemNode As TreeNode In Parent.Nodes
+            If ItemNode.Name = Name Then
+                pNode = ItemNode
+            End If
+        Next
+
+        Return pNode
+    End Function
+
+    Private Sub MergeFolders(ByVal Existing As POIFolder, ByVal Merge As POIFolder)
+        Dim pConflictDlg As ConflictDialog
+        Dim pIndex As Integer
+        Dim pDelFolder As POIFolder
+        Dim pExptFoldersCollec As Hashtable
+
+        pExptFoldersCollec = pMX.TreeFolders
+        pDelFolder = pExptFoldersCollec(New Guid("{00000000-0000-0000-0000-000000000001}"))
+
+        ' A POI is matched by its DegMinSec-formatted value, so two points that format alike count
+        ' as the same POI.
+        For Each CheckPoi As POI In Merge.POIs
+            pIndex = -1
+            For Each ExPoi As POI In Existing.POIs
+                If ExPoi(CoordinateConverter.CoordinateFormat.DegMinSec) = CheckPoi(CoordinateConverter.CoordinateFormat.DegMinSec) Then
+                    pIndex = Existing.POIs.IndexOf(ExPoi)
+                    Exit For
+                End If
+            Next
+
+            'poi exists
+            If pIndex >= 0 Then
+                'poi is marked as deleted in igo
+                If CheckPoi.DeletedFlag Then
+                    Existing.POIs.Item(pIndex).SetDeleted()
+                    pDelFolder.POIs.Add(Existing.POIs.Item(pIndex))
+                    Existing.POIs.RemoveAt(pIndex)
+                ElseIf Not CheckPoi.Name = Existing.POIs.Item(pIndex).Name Or Not CheckPoi.Description = Existing.POIs.Item(pIndex).Description Or Not CheckPoi.i_Icon = Existing.POIs.Item(pIndex).i_Icon Then
+                    'an update is necessary
+                    pConflictDlg = New ConflictDialog(Existing.POIs.Item(pIndex), CheckPoi, Existing.Name, pMX.CoordinateDisplayFormat, pMX)
+                    ' Yes replaces the existing POI, No keeps it, and any other result adds the
+                    ' incoming POI as well.
+                    Select Case pConflictDlg.ShowDialog(pMX)
+                        Case DialogResult.Yes
+                            Existing.POIs.Item(pIndex) = CheckPoi ' == UPDATE
+                        Case DialogResult.No
+                            'Do nothing
+                        Case Else
+                            Existing.POIs.Add(CheckPoi) ' == ADD A COPY
+                    End Select
+                End If
+            Else 'poi don't exist
+                If CheckPoi.DeletedFlag Then
+                    pDelFolder.POIs.Add(CheckPoi)
+                Else
+                    Existing.POIs.Add(CheckPoi)
+                End If
+            End If
+        Next
+    End Sub
+#End Region
+
+#Region "Export"
+
+    Public Sub Export(ByVal iGODbFileName As String)
+
+        If pMX.InvokeRequired Then
+            pMX.Invoke(New DelegateExport(AddressOf _Export), iGODbFileName)
+        Else
+            _Export(iGODbFileName)
+        End If
+
+    End Sub
+
+    Private Sub _Export(ByVal iGODbFileName As String)
+        Dim pDoc As New iGODBDocument(iGODbFileName)
+        Dim pFolderID As Guid
+        Dim pRowID As Integer
+        Dim pTreeRowID As Integer
+        Dim pPOIFolder As POIFolder
+        Dim pExptFoldersCollec As Hashtable
+
+        If IsNothing(pDoc) Then
+            Exit Sub
+        End If
+
+        'SIMPLE TRICK TO CLEANUP THE DATABASE
+        pDoc.CleanupDB(iGODBDocument.DBTables.Folders)
+        pDoc.CleanupDB(iGODBDocument.DBTables.POIs)
+
+        ' The first folder is saved as row 1 and its POIs refer to 0. POI row IDs run across all
+        ' folders: with 2 POIs in A, B's first is 3.
+        pRowID = 1
+        pTreeRowID = 1
+
+        pExptFoldersCollec = pMX.TreeFolders
+
+        For Each INode As TreeNode In pMX.iGODBFolderNode.Nodes
+            pFolderID = CType(INode.Tag, Guid)
+            If Not pFolderID = New Guid("{00000000-0000-0000-0000-000000000001}") Then
+                ' A node without a TreeFolders entry is skipped and uses no row ID.
+                If pExptFoldersCollec.ContainsKey(pFolderID) Then
+                    pPOIFolder = pExptFoldersCollec.Item(pFolderID)
+                    pDoc.SaveFolder(pPOIFolder, pRowID)
+                    For Each IPOI As POI In pPOIFolder.POIs
+                        pDoc.SavePOI(IPOI, pRowID - 1, pTreeRowID)
+                        pTreeRowID += 1
+                    Next
+                    pRowID += 1
+                End If
+            End If
+        Next
+
+        pDoc.Close()
+
+    End Sub
+#End Region
+
+#Region "Get Tree"
+
+    Public Function GetTree(ByVal FileName As String) As POIFolders
+        Dim pDoc As New iGODBDocument(FileName)
+        Dim pPOIFolders As POIFolders
+
+        pPOIFolders = pDoc.GetTree
+        pDoc.Close()
+
+        Return pPOIFolders
+    End Function
+
+#End Region
+
+#Region "Get Tracks"
+    Public Function GetTracks(ByVal FileName As String) As Tracks
+        Dim pDoc As New iGODBDocument(FileName)
+        Dim pTracks As Tracks
+
+        pTracks = pDoc.GetTracks()
+        pDoc.Close()
+
+        Return pTracks
+    End Function
+#End Region
+
+#Region "Delegate"
+
+    Private Delegate Sub DelegateImport(ByVal iGODbFileName As String)
+    Private Delegate Sub DelegateExport(ByVal iGODbFileName As String)
+
+#End Region
+
+End Class
