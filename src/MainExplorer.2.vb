@@ -193,6 +193,74 @@ Partial Public Class MainExplorer
         End If
     End Sub
 
+    Private Sub CreateNewTree()
+        ' Builds the empty tree: the database root node with the recycle bin under it.
+        TreeView.Nodes.Clear()
+        TreeFolders.Clear()
+
+        Dim ppRoot As New POIFolder
+        ppRoot.ID = New Guid("{00000000-0000-0000-0000-000000000000}")
+        ppRoot.Name = RM.GetString("MainExplorer_iGORootFolderName")
+        TreeFolders.Add(ppRoot.ID, ppRoot)
+        iGODBFolderNode = TreeView.Nodes.Add(ppRoot.Name)
+        iGODBFolderNode.Tag = ppRoot.ID
+        iGODBFolderNode.ImageIndex = 3
+        iGODBFolderNode.SelectedImageIndex = 3
+
+        Dim ppRecBin As New POIFolder
+        ppRecBin.ID = New Guid("{00000000-0000-0000-0000-000000000001}")
+        ppRecBin.Name = RM.GetString("MainExplorer_iGORecycleBinName")
+        TreeFolders.Add(ppRecBin.ID, ppRecBin)
+        iGODBRecBinNode = iGODBFolderNode.Nodes.Add(ppRecBin.Name)
+        iGODBRecBinNode.Tag = ppRecBin.ID
+        iGODBRecBinNode.ImageIndex = 4
+        iGODBRecBinNode.SelectedImageIndex = 4
+
+        TreeView.ExpandAll()
+        LoadListView()
+    End Sub
+
+    Friend Sub LoadFolder(ByVal Folder As POIFolder, ByVal Parent As TreeNode, ByVal iGODB As Boolean)
+        ' Adds a folder, its subfolders and POIs to the tree and to TreeFolders under Parent
+        ' (Nothing: top level). Database folders go in above the recycle bin.
+
+        ' A saved project holds the recycle bin as a folder named with its ID: its POIs go back
+        ' into the bin.
+        If Folder.Name = "{00000000-0000-0000-0000-000000000001}" Then
+            CType(TreeFolders(New Guid("{00000000-0000-0000-0000-000000000001}")), POIFolder).POIs.AddRange(Folder.POIs)
+            Exit Sub
+        End If
+
+        ' A folder that is in the tree already (a pasted copy) goes in as a new folder.
+        If TreeFolders.ContainsKey(Folder.ID) Then
+            Dim ppCopy As New POIFolder
+            ppCopy.Name = Folder.Name
+            For Each ppPOI As POI In Folder.POIs
+                ppCopy.POIs.Add(ppPOI.Clone)
+            Next
+            ppCopy.Subfolders = Folder.Subfolders
+            Folder = ppCopy
+        End If
+
+        Dim ppNode As New TreeNode(Folder.Name)
+        ' iGODBManager finds database folders by the node's Name.
+        ppNode.Name = Folder.Name
+        ppNode.Tag = Folder.ID
+        TreeFolders.Add(Folder.ID, Folder)
+
+        If IsNothing(Parent) Then
+            TreeView.Nodes.Add(ppNode)
+        ElseIf iGODB And iGODBRecBinNode.Parent Is Parent Then
+            Parent.Nodes.Insert(iGODBRecBinNode.Index, ppNode)
+        Else
+            Parent.Nodes.Add(ppNode)
+        End If
+
+        For Each ppSubfolder As POIFolder In Folder.Subfolders
+            LoadFolder(ppSubfolder, ppNode, False)
+        Next
+    End Sub
+
 #End Region
 
 #Region "ListView"

@@ -1,6 +1,18 @@
 Partial Class MainExplorer
   Inherits System.Windows.Forms.Form
 
+  'Form overrides dispose to clean up the component list.
+  <System.Diagnostics.DebuggerNonUserCode()> _
+  Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+    If disposing AndAlso components IsNot Nothing Then
+      components.Dispose()
+    End If
+    MyBase.Dispose(disposing)
+  End Sub
+
+  'Required by the Windows Form Designer
+  Private components As System.ComponentModel.IContainer
+
   'NOTE: The following procedure is required by the Windows Form Designer
   'It can be modified using the Windows Form Designer.  
   'Do not modify it using the code editor.
@@ -923,4 +935,43 @@ Partial Class MainExplorer
     Me.ResumeLayout(False)
 
   End Sub
+  Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents ContentsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents CopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents CutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents DetailsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents EditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents IndexToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents LargeIconsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents ListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents ListViewToolStripButton As System.Windows.Forms.ToolStripDropDownButton
+  Friend WithEvents MenuStrip As System.Windows.Forms.MenuStrip
+  Friend WithEvents NewProjectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents OpenProjectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents PasteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents SaveProjectAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents SaveProjectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents SearchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents SelectAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents SmallIconsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents SplitContainer As System.Windows.Forms.SplitContainer
+  Friend WithEvents StatusBarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents StatusStrip As System.Windows.Forms.StatusStrip
+  Friend WithEvents TileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents ToolBarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
+  Friend WithEvents ToolStripContainer As System.Windows.Forms.ToolStripContainer
+  Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+  Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+  Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+  Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+  Friend WithEvents ToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
+  Friend WithEvents ToolTip As System.Windows.Forms.ToolTip
+  Friend WithEvents ToolsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents TreeNodeImageList As System.Windows.Forms.ImageList
+  Friend WithEvents ViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -285,7 +285,7 @@ End Class
         Clone.i_Params = i_Params
     End Function
 
-    Public ReadOnly Property Coordinates(ByVal Format As CoordinateConverter.CoordinateFormat) As String
+    Default Public ReadOnly Property Item(ByVal Format As CoordinateConverter.CoordinateFormat) As String
         Get
             Dim LonConvert As New CoordinateConverter(Lon)
             Dim LatConvert As New CoordinateConverter(Lat)
