@@ -27,7 +27,7 @@ Public Class UniTextReader
     ''' <summary>
     ''' lpi is in and out: on entry the tests to run, on return the tests that passed.
     ''' </summary>
-    Declare Function IsTextUnicode Lib "advapi32" (ByRef lpBuffer As Object, ByVal cb As Integer, ByRef lpi As Integer) As Integer
+    Declare Function IsTextUnicode Lib "advapi32" (ByVal lpBuffer As Byte(), ByVal cb As Integer, ByRef lpi As Integer) As Integer
 
     ''' <summary>
     ''' reads the text from a file regardless of storage format (Unicode, Unicode Big Endian, ASCII)
