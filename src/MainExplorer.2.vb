@@ -12,6 +12,151 @@ Partial Public Class MainExplorer
         End If
     End Sub
 
+    Private Sub ListView_ItemDrag(ByVal sender As Object, ByVal e As ItemDragEventArgs) Handles ListView.ItemDrag
+        ' The selected POIs are dragged with the folder they come from.
+        If IsNothing(TreeView.SelectedNode) Then Exit Sub
+        Dim ppContainer As New POIDragDropContainer
+        ppContainer.ParentID = CType(TreeView.SelectedNode.Tag, Guid)
+        For Each ppListViewItem As ListViewItem In ListView.SelectedItems
+            ppContainer.POIs.Add(ppListViewItem.Tag)
+        Next
+        DoDragDrop(ppContainer, DragDropEffects.Move)
+    End Sub
+
+    Private Function TreeDropTarget(ByVal e As DragEventArgs, ByRef Before As Boolean) As TreeNode
+        ' The node under the mouse; a folder dropped on the top quarter of a node goes in before it.
+        Dim ppPoint As Point = TreeView.PointToClient(New Point(e.X, e.Y))
+        Dim ppNode As TreeNode = TreeView.GetNodeAt(ppPoint)
+        Before = Not IsNothing(ppNode) AndAlso e.Data.GetDataPresent(GetType(TreeNode)) AndAlso ppPoint.Y < ppNode.Bounds.Top + ppNode.Bounds.Height \ 4
+        Return ppNode
+    End Function
+
+    Private Function TreeDropEffect(ByVal Data As IDataObject, ByVal Node As TreeNode, ByVal Before As Boolean) As DragDropEffects
+        ' A drop is refused where the menus refuse the same: the recycle bin takes no folder, POI
+        ' or import, the root no POI, and a database folder no subfolder.
+        If IsNothing(Node) Then Return DragDropEffects.None
+        Dim ppTarget As TreeNode = Node
+        If Before Then ppTarget = Node.Parent
+        If Not IsNothing(ppTarget) AndAlso CType(ppTarget.Tag, Guid) = New Guid("{00000000-0000-0000-0000-000000000001}") Then Return DragDropEffects.None
+
+        If Data.GetDataPresent(GetType(TreeNode)) Then
+            Dim ppDropNode As TreeNode = Data.GetData(GetType(TreeNode))
+            If Node Is ppDropNode Then Return DragDropEffects.None
+            ' A folder cannot go into itself or one of its subfolders.
+            Dim ppParent As TreeNode = ppTarget
+            Do While Not IsNothing(ppParent)
+                If ppParent Is ppDropNode Then Return DragDropEffects.None
+                ppParent = ppParent.Parent
+            Loop
+            If Not IsNothing(ppTarget) AndAlso ppTarget.Parent Is iGODBFolderNode Then Return DragDropEffects.None
+            Return DragDropEffects.Move
+        ElseIf Data.GetDataPresent(GetType(POIDragDropContainer)) Then
+            If Node Is iGODBFolderNode Then Return DragDropEffects.None
+            Return DragDropEffects.Move
+        ElseIf Data.GetDataPresent(DataFormats.FileDrop) Then
+            Return DragDropEffects.Copy
+        End If
+        Return DragDropEffects.None
+    End Function
+
+    Private Sub TreeView_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles TreeView.DragEnter, TreeView.DragOver
+        Dim ppBefore As Boolean
+        Dim ppNode As TreeNode = TreeDropTarget(e, ppBefore)
+        e.Effect = TreeDropEffect(e.Data, ppNode, ppBefore)
+        If e.Effect = DragDropEffects.None Then ppNode = Nothing
+        If Not (ppNode Is LastDragDropTreeNodeTarget And ppBefore = LastDragDropTreeNodeMode) Then DrawTreeDragDropSelector(ppNode, ppBefore)
+    End Sub
+
+    Private Sub TreeView_DragLeave(ByVal sender As Object, ByVal e As EventArgs) Handles TreeView.DragLeave
+        DrawTreeDragDropSelector(Nothing, False)
+    End Sub
+
+    Private Sub TreeView_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles TreeView.DragDrop
+        Dim ppBefore As Boolean
+        Dim ppNode As TreeNode = TreeDropTarget(e, ppBefore)
+        DrawTreeDragDropSelector(Nothing, False)
+        If TreeDropEffect(e.Data, ppNode, ppBefore) = DragDropEffects.None Then Exit Sub
+
+        If e.Data.GetDataPresent(GetType(TreeNode)) Then
+            Dim ppDropNode As TreeNode = e.Data.GetData(GetType(TreeNode))
+            If ppNode Is iGODBFolderNode Or (ppBefore And ppNode.Parent Is iGODBFolderNode) Then
+                DropFoldersToiGODB(ppDropNode, iGODBFolderNode)
+            Else
+                ppDropNode.Remove()
+                If Not ppBefore Then
+                    ppNode.Nodes.Add(ppDropNode)
+                ElseIf IsNothing(ppNode.Parent) Then
+                    TreeView.Nodes.Insert(ppNode.Index, ppDropNode)
+                Else
+                    ppNode.Parent.Nodes.Insert(ppNode.Index, ppDropNode)
+                End If
+                ppDropNode.EnsureVisible()
+                ProjectChanged = True
+            End If
+        ElseIf e.Data.GetDataPresent(GetType(POIDragDropContainer)) Then
+            ' The POIs move from their folder into the one they are dropped on.
+            Dim ppContainer As POIDragDropContainer = e.Data.GetData(GetType(POIDragDropContainer))
+            Dim ppFolder As POIFolder = TreeFolders(ppNode.Tag)
+            If ppFolder.ID = ppContainer.ParentID Then Exit Sub
+            For Each ppPOI As POI In ppContainer.POIs
+                CType(TreeFolders(ppContainer.ParentID), POIFolder).POIs.Remove(ppPOI)
+                ppFolder.POIs.Add(ppPOI)
+            Next
+            LoadListView()
+            ProjectChanged = True
+        Else
+            DragDropImportFiles(e.Data.GetData(DataFormats.FileDrop), ppNode)
+        End If
+    End Sub
+
+    Private Sub ListView_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles ListView.DragEnter, ListView.DragOver
+        ' POIs of the listed folder move between its items; files import into the listed folder.
+        Dim ppItem As ListViewItem = Nothing
+        e.Effect = DragDropEffects.None
+        If IsNothing(TreeView.SelectedNode) Then Exit Sub
+        If e.Data.GetDataPresent(GetType(POIDragDropContainer)) Then
+            If CType(e.Data.GetData(GetType(POIDragDropContainer)), POIDragDropContainer).ParentID = CType(TreeView.SelectedNode.Tag, Guid) Then
+                e.Effect = DragDropEffects.Move
+                Dim ppPoint As Point = ListView.PointToClient(New Point(e.X, e.Y))
+                ppItem = ListView.GetItemAt(ppPoint.X, ppPoint.Y)
+            End If
+        ElseIf e.Data.GetDataPresent(DataFormats.FileDrop) Then
+            e.Effect = TreeDropEffect(e.Data, TreeView.SelectedNode, False)
+        End If
+        If Not ppItem Is LastDragDropListViewTarget Then DrawListDragDropSelector(ppItem)
+    End Sub
+
+    Private Sub ListView_DragLeave(ByVal sender As Object, ByVal e As EventArgs) Handles ListView.DragLeave
+        DrawListDragDropSelector(Nothing)
+    End Sub
+
+    Private Sub ListView_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles ListView.DragDrop
+        Dim ppTarget As ListViewItem = LastDragDropListViewTarget
+        ListView_DragOver(sender, e)
+        DrawListDragDropSelector(Nothing)
+        If e.Effect = DragDropEffects.None Then Exit Sub
+
+        If e.Data.GetDataPresent(GetType(POIDragDropContainer)) Then
+            ' The POIs go in before the item under the mouse, or at the end.
+            Dim ppContainer As POIDragDropContainer = e.Data.GetData(GetType(POIDragDropContainer))
+            Dim ppFolder As POIFolder = TreeFolders(ppContainer.ParentID)
+            If Not IsNothing(ppTarget) AndAlso ppContainer.POIs.Contains(ppTarget.Tag) Then Exit Sub
+            For Each ppPOI As POI In ppContainer.POIs
+                ppFolder.POIs.Remove(ppPOI)
+            Next
+            If IsNothing(ppTarget) Then
+                ppFolder.POIs.AddRange(ppContainer.POIs)
+            Else
+                ppFolder.POIs.InsertRange(ppFolder.POIs.IndexOf(ppTarget.Tag), ppContainer.POIs)
+            End If
+            LoadListView()
+            ProjectChanged = True
+        Else
+            DragDropImportFiles(e.Data.GetData(DataFormats.FileDrop), TreeView.SelectedNode)
+            LoadListView()
+        End If
+    End Sub
+
 #End Region
 
 #Region "ActiveSync"
@@ -284,7 +429,7 @@ Partial Public Class MainExplorer
 
                 Dim ppPOI As POI
                 For Each ppPOI In ppSelectedFolder.POIs
-                    Dim ppListViewItem As ListViewItem = ListView.Items.Add(ppPOI.Name)
+                    Dim ppListViewItem As ListViewItem = ListView.Items.Add(New POIListViewItem(ppPOI.Name))
                     LoadListViewItem(ppListViewItem, ppPOI)
                 Next
             End If

@@ -375,7 +375,7 @@ Partial Public Class MainExplorer
         If Not EdResult = Windows.Forms.DialogResult.OK Then Exit Sub
         NewPOI = EdDlg.POI
 
-        LVItem = ListView.Items.Add(NewPOI.Name)
+        LVItem = ListView.Items.Add(New POIListViewItem(NewPOI.Name))
         ' This needs a selected folder node. New POI is enabled only when a node is selected that
         ' is neither the root nor the recycle bin.
         FolderID = TreeView.SelectedNode.Tag
