@@ -94,6 +94,7 @@ Public Class DragDropTests
         Dim Sub1 As TreeNode = AddFolder(MX, "Sub", A)
         Dim DB As TreeNode = AddFolder(MX, "DB", MX.iGODBFolderNode)
         Dim Files As New DataObject(DataFormats.FileDrop, New String() {Write("refused.kml", TwoFolderKml)})
+        MX.TreeView.ExpandAll()
         Assert.Equal(DragDropEffects.None, Drop(MX.TreeView, Sub1, Into(MX.iGODBRecBinNode)))
         Assert.Equal(DragDropEffects.None, Drop(MX.TreeView, Container(A, MX, 0), Into(MX.iGODBRecBinNode)))
         Assert.Equal(DragDropEffects.None, Drop(MX.TreeView, Files, Into(MX.iGODBRecBinNode)))
