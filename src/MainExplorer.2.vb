@@ -367,7 +367,7 @@ Partial Public Class MainExplorer
 
     Friend Sub LoadFolder(ByVal Folder As POIFolder, ByVal Parent As TreeNode, ByVal iGODB As Boolean)
         ' Adds a folder, its subfolders and POIs to the tree and to TreeFolders under Parent
-        ' (Nothing: top level). Database folders go in above the recycle bin.
+        ' (Nothing: top level). Folders under the database root go in above the recycle bin.
 
         ' A saved project holds the recycle bin as a folder named with its ID: its POIs go back
         ' into the bin.
@@ -395,7 +395,7 @@ Partial Public Class MainExplorer
 
         If IsNothing(Parent) Then
             TreeView.Nodes.Add(ppNode)
-        ElseIf iGODB And iGODBRecBinNode.Parent Is Parent Then
+        ElseIf iGODBRecBinNode.Parent Is Parent Then
             Parent.Nodes.Insert(iGODBRecBinNode.Index, ppNode)
         Else
             Parent.Nodes.Add(ppNode)
