@@ -331,10 +331,10 @@ Public Class ExcelExportDlg
         If Not pInitialized Then Exit Sub
 
         ' The HDR setting changes which column names Jet reports, so the lists are rebuilt on the
-        ' new connection.
+        ' new connection. When ReloadColumns itself checks the locked box, it is filling the lists.
         ReOpen(UseFirstRowAsColumnNames.Checked)
 
-        ReloadColumns()
+        If UseFirstRowAsColumnNames.Enabled Then ReloadColumns()
 
     End Sub
 
