@@ -142,7 +142,7 @@ End Class
 
     Public Sub Unpack(ByVal Data() As Byte)
         ' Records shorter than this are ignored, and every field keeps its previous value.
-        If Data.Length < 47 Then ' Ha nincs benne legalabb 1 karakter, akkor nem fog vegbemenni
+        If Data.Length < 37 Then ' Ha nincs benne legalabb 1 karakter, akkor nem fog vegbemenni
             Exit Sub
         End If
 
