@@ -67,7 +67,7 @@ Public Class iGODBManager
             ' the bin.
             If Folder.DeletedFlag Then
                 For Each IPoi As POI In Folder.POIs
-                    pDelFolder.POIs.Add(IPoi)
+                    AddToBin(pDelFolder, IPoi)
                 Next
                 Folder.POIs.Clear()
             Else
@@ -79,7 +79,7 @@ Public Class iGODBManager
                 pExisted = False
                 For Each IPoi As POI In Folder.POIs
                     If IPoi.DeletedFlag Then
-                        pDelFolder.POIs.Add(IPoi)
+                        AddToBin(pDelFolder, IPoi)
                     End If
                 Next
             End If
@@ -170,12 +170,23 @@ Public Class iGODBManager
                 End If
             Else 'poi don't exist
                 If CheckPoi.DeletedFlag Then
-                    pDelFolder.POIs.Add(CheckPoi)
+                    AddToBin(pDelFolder, CheckPoi)
                 Else
                     Existing.POIs.Add(CheckPoi)
                 End If
             End If
         Next
+    End Sub
+
+    ''' <summary>
+    ''' A POI deleted in the database is added to the bin unless the bin holds it already (same
+    ''' name and position), so importing the same database again does not fill the bin twice.
+    ''' </summary>
+    Private Sub AddToBin(ByVal Bin As POIFolder, ByVal DeletedPOI As POI)
+        For Each BinPOI As POI In Bin.POIs
+            If BinPOI.Name = DeletedPOI.Name And BinPOI(CoordinateConverter.CoordinateFormat.DegMinSec) = DeletedPOI(CoordinateConverter.CoordinateFormat.DegMinSec) Then Exit Sub
+        Next
+        Bin.POIs.Add(DeletedPOI)
     End Sub
 #End Region
 
