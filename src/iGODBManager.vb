@@ -138,12 +138,13 @@ Public Class iGODBManager
 
         ' A POI is matched by its DegMinSec-formatted value, so two points that format alike count
         ' as the same POI.
+        ' Of several stored at that position, one equal to the incoming POI is taken, else the last.
         For Each CheckPoi As POI In Merge.POIs
             pIndex = -1
             For Each ExPoi As POI In Existing.POIs
                 If ExPoi(CoordinateConverter.CoordinateFormat.DegMinSec) = CheckPoi(CoordinateConverter.CoordinateFormat.DegMinSec) Then
                     pIndex = Existing.POIs.IndexOf(ExPoi)
-                    Exit For
+                    If ExPoi.Name = CheckPoi.Name And ExPoi.Description = CheckPoi.Description And ExPoi.i_Icon = CheckPoi.i_Icon Then Exit For
                 End If
             Next
 
@@ -156,6 +157,7 @@ Public Class iGODBManager
                     Existing.POIs.RemoveAt(pIndex)
                 ElseIf Not CheckPoi.Name = Existing.POIs.Item(pIndex).Name Or Not CheckPoi.Description = Existing.POIs.Item(pIndex).Description Or Not CheckPoi.i_Icon = Existing.POIs.Item(pIndex).i_Icon Then
                     'an update is necessary
+                    If My.Settings.ConflictMethod = "Merge" Then Existing.POIs.Add(CheckPoi) : Continue For
                     pConflictDlg = New ConflictDialog(Existing.POIs.Item(pIndex), CheckPoi, Existing.Name, pMX.CoordinateDisplayFormat, pMX)
                     ' Yes replaces the existing POI, No keeps it, and any other result adds the
                     ' incoming POI as well.
