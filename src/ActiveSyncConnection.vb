@@ -47,7 +47,7 @@ Public Class ActiveSyncConnection
             '' Do Nothing
         End Try
     End Sub
-    Private Sub OnConnected()
+    Friend Sub OnConnected()
         ' iGODBFolder is joined to the file name without a separator, so it must already end with
         ' a backslash.
         If pRAPI.DeviceFileExists(pMX.iGODBFolder & "iGO.db") Then

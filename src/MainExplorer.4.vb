@@ -623,6 +623,8 @@ Partial Public Class MainExplorer
 
         Dim Options As New OptionsDialog(Me)
         Options.ShowDialog(Me)
+        ' A database folder chosen while no navigator was found is looked at at once.
+        If Not IsNothing(ActiveSync) AndAlso ActiveSync.State = ActiveSyncConnection.ConnectionStates.iGONotFound Then ActiveSync.OnConnected()
 
     End Sub
 
