@@ -67,7 +67,7 @@ Public Class iGODBManager
             ' the bin.
             If Folder.DeletedFlag Then
                 For Each IPoi As POI In Folder.POIs
-                    pDelFolder.POIs.Add(IPoi)
+                    AddToBin(pDelFolder, IPoi)
                 Next
                 Folder.POIs.Clear()
             Else
@@ -79,7 +79,7 @@ Public Class iGODBManager
                 pExisted = False
                 For Each IPoi As POI In Folder.POIs
                     If IPoi.DeletedFlag Then
-                        pDelFolder.POIs.Add(IPoi)
+                        AddToBin(pDelFolder, IPoi)
                     End If
                 Next
             End If
@@ -138,12 +138,13 @@ Public Class iGODBManager
 
         ' A POI is matched by its DegMinSec-formatted value, so two points that format alike count
         ' as the same POI.
+        ' Of several stored at that position, one equal to the incoming POI is taken, else the last.
         For Each CheckPoi As POI In Merge.POIs
             pIndex = -1
             For Each ExPoi As POI In Existing.POIs
                 If ExPoi(CoordinateConverter.CoordinateFormat.DegMinSec) = CheckPoi(CoordinateConverter.CoordinateFormat.DegMinSec) Then
                     pIndex = Existing.POIs.IndexOf(ExPoi)
-                    Exit For
+                    If ExPoi.Name = CheckPoi.Name And ExPoi.Description = CheckPoi.Description And ExPoi.i_Icon = CheckPoi.i_Icon Then Exit For
                 End If
             Next
 
@@ -156,6 +157,7 @@ Public Class iGODBManager
                     Existing.POIs.RemoveAt(pIndex)
                 ElseIf Not CheckPoi.Name = Existing.POIs.Item(pIndex).Name Or Not CheckPoi.Description = Existing.POIs.Item(pIndex).Description Or Not CheckPoi.i_Icon = Existing.POIs.Item(pIndex).i_Icon Then
                     'an update is necessary
+                    If My.Settings.ConflictMethod = "Merge" Then Existing.POIs.Add(CheckPoi) : Continue For
                     pConflictDlg = New ConflictDialog(Existing.POIs.Item(pIndex), CheckPoi, Existing.Name, pMX.CoordinateDisplayFormat, pMX)
                     ' Yes replaces the existing POI, No keeps it, and any other result adds the
                     ' incoming POI as well.
@@ -170,12 +172,23 @@ Public Class iGODBManager
                 End If
             Else 'poi don't exist
                 If CheckPoi.DeletedFlag Then
-                    pDelFolder.POIs.Add(CheckPoi)
+                    AddToBin(pDelFolder, CheckPoi)
                 Else
                     Existing.POIs.Add(CheckPoi)
                 End If
             End If
         Next
+    End Sub
+
+    ''' <summary>
+    ''' A POI deleted in the database is added to the bin unless the bin holds it already (same
+    ''' name and position), so importing the same database again does not fill the bin twice.
+    ''' </summary>
+    Private Sub AddToBin(ByVal Bin As POIFolder, ByVal DeletedPOI As POI)
+        For Each BinPOI As POI In Bin.POIs
+            If BinPOI.Name = DeletedPOI.Name And BinPOI(CoordinateConverter.CoordinateFormat.DegMinSec) = DeletedPOI(CoordinateConverter.CoordinateFormat.DegMinSec) Then Exit Sub
+        Next
+        Bin.POIs.Add(DeletedPOI)
     End Sub
 #End Region
 
