@@ -100,6 +100,8 @@ Partial Public Class MainExplorer
             If ppFolder.ID = ppContainer.ParentID Then Exit Sub
             For Each ppPOI As POI In ppContainer.POIs
                 CType(TreeFolders(ppContainer.ParentID), POIFolder).POIs.Remove(ppPOI)
+                ' A POI moved out of the recycle bin is no longer deleted.
+                ppPOI.UnDelete()
                 ppFolder.POIs.Add(ppPOI)
             Next
             LoadListView()

@@ -774,12 +774,12 @@ Public Class CoordinateConverter
         pDeg = Math.Truncate(pDec)
         dblDelta = Math.Abs(pDec) - Math.Abs(pDeg)
 
-        ' Rounding to 10 places removes floating residue, so that a value like 0.5 does not end up
-        ' as 29.999… minutes.
+        ' Rounding to 10 places, here and again in minutes, removes floating residue, so that a
+        ' value like 0.05 does not end up as 2 minutes 59.999… seconds.
         dblDelta = Math.Round(dblDelta, 10)
 
         ' For example, 47.5125 gives Deg 47, GPSMin 30.75, Min 30 and Sec 45.
-        dblDelta = (dblDelta * 60)
+        dblDelta = Math.Round(dblDelta * 60, 10)
         pMin = Math.Truncate(dblDelta)
 
         Dim dblDelta2 As Double = dblDelta - pMin

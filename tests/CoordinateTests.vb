@@ -21,6 +21,7 @@ Public Class CoordinateTests
         Assert.Equal("S 47°30.75000'", C.ToString(CoordinateConverter.CoordinateFormat.DegMin, CoordinateConverter.CoordinateType.Lat, True))
         Assert.Equal("-47°30'45.000""", C.ToString(CoordinateConverter.CoordinateFormat.DegMinSec, CoordinateConverter.CoordinateType.Lat, False))
         Assert.Equal("-47.5125000000", C.ToString(CoordinateConverter.CoordinateFormat.KML, CoordinateConverter.CoordinateType.Lat, True))
+        Assert.Equal("E 19°03'00.000""", New CoordinateConverter(19.05).ToString(CoordinateConverter.CoordinateFormat.DegMinSec, CoordinateConverter.CoordinateType.Lon, True))
     End Sub
 
 End Class
