@@ -73,6 +73,12 @@ Public Class DragDropTests
         Drop(MX.TreeView, Container(A, MX, 0, 2), Into(B))
         Assert.Equal("a3,a2", String.Join(",", FolderOf(MX, B).POIs.ToArray().Select(Function(P) CType(P, POI).Name)))
         Assert.Equal(1, FolderOf(MX, A).POIs.Count)
+
+        Dim Gone As POI = NewPOI("gone", 4, 4)
+        Gone.SetDeleted()
+        FolderOf(MX, MX.iGODBRecBinNode).POIs.Add(Gone)
+        Drop(MX.TreeView, Container(MX.iGODBRecBinNode, MX, 0), Into(B))
+        Assert.False(Gone.DeletedFlag)
     End Sub
 
     <Fact>
