@@ -404,6 +404,8 @@ Partial Public Class MainExplorer
         For Each ppSubfolder As POIFolder In Folder.Subfolders
             LoadFolder(ppSubfolder, ppNode, False)
         Next
+        ' From here the nodes hold the subfolders, as for created folders (AddFolderToKML).
+        Folder.Subfolders = New POIFolders
     End Sub
 
 #End Region

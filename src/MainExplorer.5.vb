@@ -119,7 +119,7 @@ Partial Public Class MainExplorer
     End Sub
 
     Private Sub CopyLVCxToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyLVCxToolStripMenuItem.Click
-        CopyToClipBoard(True)
+        CopyToClipBoard(False)
     End Sub
 
     Private Sub PasteLVCxToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PasteLVCxToolStripMenuItem.Click
@@ -127,7 +127,7 @@ Partial Public Class MainExplorer
     End Sub
 
     Private Sub CopyCxToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyCxToolStripMenuItem.Click
-        CopyToClipBoard(False)
+        CopyToClipBoard(True)
     End Sub
 
     Private Sub PasteCxToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PasteCxToolStripMenuItem.Click

@@ -292,9 +292,10 @@ Public Class KMLDocument
             For Each iElement In POI.OriginalXML.ChildNodes
                 Dim mElement As XmlElement = Me.CreateElement(iElement.LocalName)
                 ' Copied children are rebuilt as elements with no namespace. A 2.0 xmlns
-                ' declaration left in their inner XML would be repeated on every child, so it is
-                ' removed. Declarations for other namespaces stay.
-                mElement.InnerXml = iElement.InnerXml.Replace("xmlns=""http://earth.google.com/kml/2.0""", "")
+                ' declaration left in their inner XML would be repeated on every child, and a 2.1
+                ' one would keep them out of the 2.0 namespace the saved file is read with, so both
+                ' are removed. Declarations for other namespaces stay.
+                mElement.InnerXml = iElement.InnerXml.Replace("xmlns=""http://earth.google.com/kml/2.0""", "").Replace("xmlns=""http://earth.google.com/kml/2.1""", "")
                 tmpElement.AppendChild(mElement)
             Next
         End If
@@ -624,7 +625,7 @@ Public Class KMZDocument
                         If reading > 0 Then bWriter.Write(buffer, 0, reading)
                     End While
                     ' The entry is decoded as UTF-8 whatever encoding the XML declaration names.
-                    KMLData = (System.Text.Encoding.UTF8.GetString(aMem.ToArray, 0, aMem.Length))
+                    KMLData = (System.Text.Encoding.UTF8.GetString(aMem.ToArray, 0, aMem.Length)).TrimStart(ChrW(&HFEFF))
 
                     bWriter.Close()
                     Stop_ = True

@@ -35,14 +35,14 @@ Public Class EditingTests
         Dim Target As TreeNode = AddFolder(MX, "Target", Nothing)
         MX.TreeView.SelectedNode = Source
         MX.ListView.Items(1).Selected = True
-        CallPrivate(MX, "CopyToClipBoard", False)
+        CallPrivate(MX, "CopyLVCxToolStripMenuItem_Click", Nothing, EventArgs.Empty)
         MX.TreeView.SelectedNode = Target
         CallPrivate(MX, "PasteFromClipboard")
         Assert.Equal("B", FolderOf(MX, Target).POIs(0).Name)
         Assert.NotSame(FolderOf(MX, Source).POIs(1), FolderOf(MX, Target).POIs(0))
 
         MX.TreeView.SelectedNode = Source
-        CallPrivate(MX, "CopyToClipBoard", True)
+        CallPrivate(MX, "CopyCxToolStripMenuItem_Click", Nothing, EventArgs.Empty)
         MX.TreeView.SelectedNode = Target
         CallPrivate(MX, "PasteFromClipboard")
         Assert.Equal("Source", Target.Nodes(0).Text)

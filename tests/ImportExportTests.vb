@@ -32,7 +32,7 @@ Public Class ImportExportTests
         Dim Kmz As String = TempFile("two.kmz")
         Using Zip As New ZipOutputStream(File.Create(Kmz))
             Zip.PutNextEntry(New ZipEntry("doc.kml"))
-            Dim Bytes() As Byte = Text.Encoding.UTF8.GetBytes(TwoFolderKml)
+            Dim Bytes() As Byte = Text.Encoding.UTF8.GetBytes(ChrW(&HFEFF) & TwoFolderKml)
             Zip.Write(Bytes, 0, Bytes.Length)
         End Using
         Assert.Equal("Gellért Hill", Import(MX, Target, Kmz).POIs(0).Name)
@@ -69,8 +69,9 @@ Public Class ImportExportTests
         Assert.Equal("Old one", Csv.POIs(0).Description)
         Assert.Equal("Hill", Csv.POIs(1).Name)
         Assert.Equal(19.05, Csv.POIs(1).Lon, 6)
-        Assert.Equal("More", Csv.Subfolders(0).Name)
-        Assert.Equal(2.5, Csv.Subfolders(0).POIs(0).Lat, 6)
+        Dim More As POIFolder = FolderOf(MX, Target.LastNode.Nodes(0))
+        Assert.Equal("More", More.Name)
+        Assert.Equal(2.5, More.POIs(0).Lat, 6)
     End Sub
 
     <Fact>
@@ -98,9 +99,10 @@ Public Class ImportExportTests
         For Each Ext As String In New String() {"kml", "gpx", "csv"}
             Dim FileName As String = TempFile("out." & Ext)
             Assert.True(CallPrivate(MX, "ExportTo" & Ext.ToUpper & "File", Tree, FileName))
-            Dim Back As POIFolder = Import(MX, AddFolder(MX, Ext, Nothing), FileName)
+            Dim Back As TreeNode = AddFolder(MX, Ext, Nothing)
+            Import(MX, Back, FileName)
             Dim All As New List(Of POI)
-            Collect(Back, All)
+            Collect(MX, Back, All)
             Assert.Equal(2, All.Count)
             Dim B As POI = All.Find(Function(P) P.Name = "B")
             Assert.Equal(-3.75, B.Lon, 6)
@@ -109,12 +111,12 @@ Public Class ImportExportTests
         Next
     End Sub
 
-    Private Sub Collect(ByVal Folder As POIFolder, ByVal All As List(Of POI))
-        For Each P As POI In Folder.POIs
+    Private Sub Collect(ByVal MX As MainExplorer, ByVal Node As TreeNode, ByVal All As List(Of POI))
+        For Each P As POI In FolderOf(MX, Node).POIs
             All.Add(P)
         Next
-        For Each F As POIFolder In Folder.Subfolders
-            Collect(F, All)
+        For Each N As TreeNode In Node.Nodes
+            Collect(MX, N, All)
         Next
     End Sub
 

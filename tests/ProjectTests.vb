@@ -13,11 +13,14 @@ Public Class ProjectTests
         Dim Shop As POI = NewPOI("Baker", 19.25, 47.125, "Bread")
         Shop.i_Icon = 7
         AddFolder(MX, "Shops", MX.iGODBFolderNode, Shop)
-        AddFolder(MX, "Sub", AddFolder(MX, "Mine", Nothing, NewPOI("Home", -1.5, 2.5)), NewPOI("Shed", 3, 4))
+        AddFolder(MX, "Sub", AddFolder(MX, "Mine", Nothing, NewPOI("Home", -1.5, 2.5)), NewPOI("Shed", 3, 4), New KMLDocument("two", TwoFolderKml).GetTree()(0).POIs(0))
         FolderOf(MX, MX.iGODBRecBinNode).POIs.Add(NewPOI("Old", 5, 6))
         Dim FileName As String = TempFile("project.kml")
         CallPrivate(MX, "SaveProject", FileName)
 
+        Open(MX, FileName)
+        ' Saved and opened once more, folders loaded from the file keep their place.
+        CallPrivate(MX, "SaveProject", FileName)
         Open(MX, FileName)
         Dim Root As TreeNode = MX.iGODBFolderNode
         Assert.Equal(2, Root.Nodes.Count)
@@ -30,7 +33,9 @@ Public Class ProjectTests
         Assert.Equal("Old", FolderOf(MX, MX.iGODBRecBinNode).POIs(0).Name)
         Dim Mine As TreeNode = MX.TreeView.Nodes(1)
         Assert.Equal("Mine", Mine.Text)
+        Assert.Equal(1, Mine.Nodes.Count)
         Assert.Equal("Shed", FolderOf(MX, Mine.Nodes(0)).POIs(0).Name)
+        Assert.Equal(19.0437, FolderOf(MX, Mine.Nodes(0)).POIs(1).Lon, 6)
         Assert.Equal(2, MX.TreeView.Nodes.Count)
     End Sub
 
