@@ -1,0 +1,40 @@
+Public Class EditorTests
+
+    Private Function OpenEditor(ByVal Format As CoordinateConverter.CoordinateFormat) As POIEditor
+        Dim Editor As New POIEditor(NewPOI("Opera", 19.05, 47.5), NewMainExplorer())
+        Editor.CoordinateFormat = Format
+        Editor.Show()
+        Return Editor
+    End Function
+
+    <Fact>
+    Public Sub EditorTakesEachFormatAndAPastedCoordinateAndRefusesABadOne()
+        Dim Editor As POIEditor = OpenEditor(CoordinateConverter.CoordinateFormat.DegMin)
+        Editor.LonTextBox.Text = "19° 75.00000'"
+        Editor.OK_Button.PerformClick()
+        Assert.Equal(DialogResult.None, Editor.DialogResult)
+        Assert.Equal(Color.Red, Editor.LonTextBox.ForeColor)
+        Assert.Equal(19.05, Editor.POI.Lon, 9)
+
+        Editor.LonTextBox.Text = "19° 30.00000'"
+        Editor.LatLabel.SelectedIndex = 1
+        Editor.OK_Button.PerformClick()
+        Assert.Equal(DialogResult.OK, Editor.DialogResult)
+        Assert.Equal(19.5, Editor.POI.Lon, 9)
+        Assert.Equal(-47.5, Editor.POI.Lat, 9)
+
+        Editor = OpenEditor(CoordinateConverter.CoordinateFormat.DegMinSec)
+        Editor.LatTextBox.Text = "47° 30' 45.000"""
+        Editor.OK_Button.PerformClick()
+        Assert.Equal(47.5125, Editor.POI.Lat, 9)
+
+        Editor = OpenEditor(CoordinateConverter.CoordinateFormat.Deg)
+        Clipboard.SetText("19.0512, 47.514, 120")
+        Editor.PasteButton.PerformClick()
+        Editor.OK_Button.PerformClick()
+        Assert.Equal(19.0512, Editor.POI.Lon, 9)
+        Assert.Equal(47.514, Editor.POI.Lat, 9)
+        Assert.Equal(120, Editor.POI.Alt)
+    End Sub
+
+End Class
