@@ -28,8 +28,9 @@ Public Class EditorTests
         Editor.OK_Button.PerformClick()
         Assert.Equal(47.5125, Editor.POI.Lat, 9)
 
-        Editor = OpenEditor(CoordinateConverter.CoordinateFormat.Deg)
+        ' Copied before the editor opens, which shows its paste button only for a coordinate then.
         Clipboard.SetText("19.0512, 47.514, 120")
+        Editor = OpenEditor(CoordinateConverter.CoordinateFormat.Deg)
         Editor.PasteButton.PerformClick()
         Editor.OK_Button.PerformClick()
         Assert.Equal(19.0512, Editor.POI.Lon, 9)
