@@ -626,10 +626,15 @@ Public Class CoordinateConverter
             ' The Deg and KML forms print the signed decimal value directly and ignore the label.
             Case CoordinateFormat.Deg
                 strTemp = String.Format("{0:0.000000}°", pDec * pSign)
+            ' DegMin and DegMinSec split the value rounded to the last digit they show (1/100000
+            ' minute, 1/1000 second), so that 59.9996 seconds carry into the minute and degree
+            ' instead of printing as 60.
             Case CoordinateFormat.DegMin
-                strTemp = String.Format("{0}{1}°{2:00.00000}'", pId, Math.Abs(pDeg), pGPSMin)
+                Dim Units As Long = Math.Round(pDec * 6000000)
+                strTemp = String.Format("{0}{1}°{2:00.00000}'", pId, Units \ 6000000, (Units Mod 6000000) / 100000)
             Case CoordinateFormat.DegMinSec
-                strTemp = String.Format("{0}{1}°{2:00}'{3:00.000}""", pId, Math.Abs(pDeg), pMin, pSec)
+                Dim Units As Long = Math.Round(pDec * 3600000)
+                strTemp = String.Format("{0}{1}°{2:00}'{3:00.000}""", pId, Units \ 3600000, Units \ 60000 Mod 60, (Units Mod 60000) / 1000)
             Case CoordinateFormat.KML
                 strTemp = String.Format("{0:0.0000000000}", pDec * pSign)
         End Select
@@ -774,12 +779,12 @@ Public Class CoordinateConverter
         pDeg = Math.Truncate(pDec)
         dblDelta = Math.Abs(pDec) - Math.Abs(pDeg)
 
-        ' Rounding to 10 places, here and again in minutes, removes floating residue, so that a
-        ' value like 0.05 does not end up as 2 minutes 59.999… seconds.
+        ' Rounding to 10 places removes floating residue, so that a value like 0.5 does not end up
+        ' as 29.999… minutes.
         dblDelta = Math.Round(dblDelta, 10)
 
         ' For example, 47.5125 gives Deg 47, GPSMin 30.75, Min 30 and Sec 45.
-        dblDelta = Math.Round(dblDelta * 60, 10)
+        dblDelta = (dblDelta * 60)
         pMin = Math.Truncate(dblDelta)
 
         Dim dblDelta2 As Double = dblDelta - pMin

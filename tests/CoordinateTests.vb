@@ -22,6 +22,10 @@ Public Class CoordinateTests
         Assert.Equal("-47°30'45.000""", C.ToString(CoordinateConverter.CoordinateFormat.DegMinSec, CoordinateConverter.CoordinateType.Lat, False))
         Assert.Equal("-47.5125000000", C.ToString(CoordinateConverter.CoordinateFormat.KML, CoordinateConverter.CoordinateType.Lat, True))
         Assert.Equal("E 19°03'00.000""", New CoordinateConverter(19.05).ToString(CoordinateConverter.CoordinateFormat.DegMinSec, CoordinateConverter.CoordinateType.Lon, True))
+        ' 47.4 as the navigator's database stores it (2^23 fixed point), a little below 47°24', and a
+        ' value a little below 20°: the shown digits carry into the minute and the degree.
+        Assert.Equal("N 47°24'00.000""", New CoordinateConverter(CInt(47.4 * 2 ^ 23) / 2 ^ 23).ToString(CoordinateConverter.CoordinateFormat.DegMinSec, CoordinateConverter.CoordinateType.Lat, True))
+        Assert.Equal("E 20°00.00000'", New CoordinateConverter(19.99999999).ToString(CoordinateConverter.CoordinateFormat.DegMin, CoordinateConverter.CoordinateType.Lon, True))
     End Sub
 
 End Class
