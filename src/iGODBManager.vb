@@ -6,6 +6,9 @@ Public Class iGODBManager
 
     Private pMX As MainExplorer
     Private pPoiConverter As POIConverter
+    ' The conflict dialog's answer given with "use this choice for all further conflicts" ticked;
+    ' None until then. A manager is made for each import, so the next import asks again.
+    Private pAlwaysAnswer As DialogResult = DialogResult.None
 
     Public Sub New(ByVal MX As MainExplorer)
         pPoiConverter = New POIConverter
@@ -129,6 +132,7 @@ Public Class iGODBManager
 
     Private Sub MergeFolders(ByVal Existing As POIFolder, ByVal Merge As POIFolder)
         Dim pConflictDlg As ConflictDialog
+        Dim pAnswer As DialogResult
         Dim pIndex As Integer
         Dim pDelFolder As POIFolder
         Dim pExptFoldersCollec As Hashtable
@@ -158,10 +162,15 @@ Public Class iGODBManager
                 ElseIf Not CheckPoi.Name = Existing.POIs.Item(pIndex).Name Or Not CheckPoi.Description = Existing.POIs.Item(pIndex).Description Or Not CheckPoi.i_Icon = Existing.POIs.Item(pIndex).i_Icon Then
                     'an update is necessary
                     If My.Settings.ConflictMethod = "Merge" Then Existing.POIs.Add(CheckPoi) : Continue For
-                    pConflictDlg = New ConflictDialog(Existing.POIs.Item(pIndex), CheckPoi, Existing.Name, pMX.CoordinateDisplayFormat, pMX)
+                    pAnswer = pAlwaysAnswer
+                    If pAnswer = DialogResult.None Then
+                        pConflictDlg = New ConflictDialog(Existing.POIs.Item(pIndex), CheckPoi, Existing.Name, pMX.CoordinateDisplayFormat, pMX)
+                        pAnswer = pConflictDlg.ShowDialog(pMX)
+                        If pConflictDlg.AlwaysCheckBox.Checked Then pAlwaysAnswer = pAnswer
+                    End If
                     ' Yes replaces the existing POI, No keeps it, and any other result adds the
                     ' incoming POI as well.
-                    Select Case pConflictDlg.ShowDialog(pMX)
+                    Select Case pAnswer
                         Case DialogResult.Yes
                             Existing.POIs.Item(pIndex) = CheckPoi ' == UPDATE
                         Case DialogResult.No

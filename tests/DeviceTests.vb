@@ -255,6 +255,21 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub AnAnswerTickedForAllIsGivenForTheOtherConflictsOfTheImport()
+        Dim MX As MainExplorer = NewMainExplorer()
+        Dim Bridges As Func(Of String, String) = Function(Description) MakeDb(TempFile("both-" & Description & ".db"), Folder("Bridges", NewPOI("Chain Bridge", 19.0437, 47.4989, Description), NewPOI("Elisabeth Bridge", 19.05, 47.49, Description)))
+        CallPrivate(MX, "ImportIGoDB", Bridges("Old"), False, False)
+        OnModal(Sub(F)
+                    CType(F, ConflictDialog).AlwaysCheckBox.Checked = True
+                    Click("Take the incoming POI")(F)
+                End Sub, Click("Keep the stored POI"))
+        CallPrivate(MX, "ImportIGoDB", Bridges("Closed"), False, False)
+        ModalTimer.Stop()
+        Assert.Single(Seen)
+        Assert.Equal("Chain Bridge:Closed,Elisabeth Bridge:Closed", Names(FolderOf(MX, MX.iGODBFolderNode.Nodes("Bridges")).POIs))
+    End Sub
+
+    <Fact>
     Public Sub DeletedFoldersAndPOIsGoToTheBinOnceAndAreNotWrittenBack()
         Dim MX As MainExplorer = NewMainExplorer()
         Dim Gone As POIFolder = Folder("Gone", NewPOI("Lost", 18, 47))
