@@ -948,6 +948,7 @@ Partial Public Class MainExplorer
             ' list is reloaded even if another folder is selected.
             ppRecycleBin.POIs.Clear()
             LoadListView()
+            ProjectChanged = True
         End If
     End Sub
 

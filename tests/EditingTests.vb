@@ -57,6 +57,7 @@ Public Class EditingTests
         Assert.Contains("(1)", MX.iGODBRecBinNode.Text)
         CallPrivate(MX, "EmptyRecycleBin")
         Assert.Empty(FolderOf(MX, MX.iGODBRecBinNode).POIs)
+        Assert.True(MX.SaveProjectToolStripMenuItem.Enabled)
     End Sub
 
     <Fact>
