@@ -8,6 +8,7 @@ Public Class CSVDocument
     Private currentFolder As POIFolder = Nothing 'Pointer to active folder
     Private dbFileName As String
     Private pContent As String
+    Private Const CSV_FIELD As String = "(?<=^|,)(\s*""(?<q>[^""]*)""\s*(?=,|$)|[^,]*)"
 
     Public Sub New(ByVal MX As MainExplorer)
         dbFileName = MainExplorer.RM.GetString("AnonymousFolderName")
@@ -58,7 +59,13 @@ Public Class CSVDocument
             ' Lines starting with "#" are comments. Only "# Folder: " changes which folder
             ' receives the following points.
             If Not pArr.Trim.StartsWith("#") Then
-                subArr = pArr.Split(",")
+                ' A field in double quotes, as AddFolder writes a name or description holding a
+                ' comma, is read whole and without its quotes.
+                Dim subFields As New ArrayList
+                For Each subField As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(pArr, CSV_FIELD)
+                    subFields.Add(If(subField.Groups("q").Success, subField.Groups("q").Value, subField.Value))
+                Next
+                subArr = subFields.ToArray(GetType(String))
                 ' Lines with fewer than three fields, such as blank lines, are skipped.
                 If subArr.Length >= 3 Then
                     cP = New POI

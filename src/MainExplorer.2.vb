@@ -456,7 +456,7 @@ Partial Public Class MainExplorer
         lvItem.Text = POI.Name
         ' Line breaks are flattened so the description fits a single-line column. A missing
         ' description becomes an empty column.
-        lvItem.SubItems.AddRange(New String() {POI.Item(CoordinateDisplayFormat), IIf(IsNothing(POI.Description), "", POI.Description.Replace(vbNewLine, " "))})
+        lvItem.SubItems.AddRange(New String() {POI.Item(CoordinateDisplayFormat), If(IsNothing(POI.Description), "", POI.Description.Replace(vbNewLine, " "))})
         lvItem.ImageIndex = POI.i_Icon
         lvItem.Tag = POI
         If IsNothing(POI.Description) = False Then

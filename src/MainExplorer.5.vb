@@ -234,7 +234,7 @@ Partial Public Class MainExplorer
 
 #Region " Clipboard Handling "
     Private Function AddFolderToClipboard(ByVal oFolder As POIFolder) As Guid
-        Dim gGUID As New Guid
+        Dim gGUID As Guid = Guid.NewGuid
 
         ' Hashtable.Add throws on a duplicate key, so any existing entry under this key is removed
         ' first.
@@ -245,7 +245,7 @@ Partial Public Class MainExplorer
     End Function
 
     Private Function AddPOIsToClipboard(ByVal oPOIs As POIs) As Guid
-        Dim gGUID As New Guid
+        Dim gGUID As Guid = Guid.NewGuid
 
         ' Same as above: the old entry is removed so Add cannot throw.
         If Me.ClipboardObjects.ContainsKey(gGUID) Then Me.ClipboardObjects.Remove(gGUID)

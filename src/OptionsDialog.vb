@@ -75,7 +75,9 @@ Public Class OptionsDialog
     Private Sub LanguageComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageComboBox.SelectedIndexChanged
         ' Check which language code this goes to
         Dim LanguageIndex As Integer = LanguageComboBox.SelectedIndex
-        If Languages.Length >= LanguageIndex * 2 Then
+        ' Without the AvailableLanguages setting the combo holds only "Default", which maps to no
+        ' code.
+        If Not IsNothing(Languages) AndAlso Languages.Length >= LanguageIndex * 2 Then
             NewLanguageCode = Languages(LanguageIndex * 2).ToLower
         End If
     End Sub
@@ -83,7 +85,7 @@ Public Class OptionsDialog
     Private Sub SaveChanges()
         ' Changed a language, so save it
         If IsNothing(NewLanguageCode) = False Then
-            If My.Settings("Language").ToString.ToLower <> NewLanguageCode Then
+            If LCase(CStr(My.Settings("Language"))) <> NewLanguageCode Then
                 My.Settings("Language") = NewLanguageCode
             End If
         End If

@@ -108,7 +108,7 @@ Public Class POIEditor
         If (pPOI.Origin = Global.iGO_POI_Explorer.POI.OriginType.iGO) And (pPOI.i_Label <> "") Then
             iGOTextBox.Text = ""
         Else
-            iGOTabPage.Hide()
+            TabControl1.TabPages.Remove(iGOTabPage)
         End If
     End Sub
 
@@ -180,6 +180,8 @@ Public Class POIEditor
     End Sub
 
     Private Sub LatTextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LatTextBox.KeyDown
+        ' Only the keystroke of a handled paste is swallowed, so the flag is cleared for each key.
+        pPasteHandled = False
         If e.Control And e.KeyCode = Keys.V Then
             PasteFromClipboard(DirectCast(sender, Control))
         End If
@@ -198,6 +200,7 @@ Public Class POIEditor
     End Sub
 
     Private Sub LonTextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LonTextBox.KeyDown
+        pPasteHandled = False
         If e.Control And e.KeyCode = Keys.V Then
             PasteFromClipboard(DirectCast(sender, Control))
         End If

@@ -142,7 +142,7 @@ End Class
 
     Public Sub Unpack(ByVal Data() As Byte)
         ' Records shorter than this are ignored, and every field keeps its previous value.
-        If Data.Length < 37 Then ' Ha nincs benne legalabb 1 karakter, akkor nem fog vegbemenni
+        If Data.Length < 37 Then
             Exit Sub
         End If
 
@@ -494,6 +494,7 @@ Public Class CoordinateConverter
         pDeg = Math.Abs(Deg)
         pMin = Min
         pSec = Sec
+        pGPSMin = pMin + (pSec / 60)
         If Deg < 0 Then
             pSign = -1
         Else
@@ -510,6 +511,7 @@ Public Class CoordinateConverter
         pDeg = Math.Abs(Deg)
         pMin = Math.Truncate(Min)
         pSec = (Min - pMin) * 60
+        pGPSMin = Min
         If Deg < 0 Then
             pSign = -1
         Else
@@ -678,6 +680,10 @@ Public Class CoordinateConverter
                 Catch ex As Exception
                     Err = True
                 End Try
+            ElseIf strTemp.Trim("."c) <> "" Then
+                ' Text that is not a number is refused. A value left blank in the editor's mask
+                ' (only its ".") is not, and neither are the blank parts below.
+                Err = True
             End If
         Else
             If strTemp.IndexOf("°") < 0 Then
@@ -694,9 +700,14 @@ Public Class CoordinateConverter
                         ' Setting Deg fixes the sign for the whole value. The minutes and seconds
                         ' that follow only add to the magnitude.
                         Me.Deg = CType(strDeg, Integer)
+                        ' "-0" is 0 to CType, so the sign of a value under one degree is taken
+                        ' from the text.
+                        If strDeg.StartsWith("-") Then pSign = -1
                     Catch ex As Exception
                         Err = True
                     End Try
+                ElseIf strDeg <> "" Then
+                    Err = True
                 End If
             End If
 
@@ -721,6 +732,8 @@ Public Class CoordinateConverter
                             Catch ex As Exception
                                 Err = True
                             End Try
+                        ElseIf strSec.Trim("."c) <> "" Then
+                            Err = True
                         End If
                     End If
                 End If
@@ -748,6 +761,8 @@ Public Class CoordinateConverter
                         Catch ex As Exception
                             Err = True
                         End Try
+                    ElseIf strMin.Trim("."c) <> "" Then
+                        Err = True
                     End If
                 End If
             End If

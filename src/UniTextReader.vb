@@ -122,12 +122,12 @@ Public Class UniTextReader
 
         End If
 
-        ' A pass of the statistics test alone is treated as UTF-8.
+        ' A pass of the statistics test alone is also taken as little-endian UTF-16.
         myIsTextUnicode = IS_TEXT_UNICODE_STATISTICS
 
         If IsTextUnicode(myBytesToTest, myBytesToTest.Length, myIsTextUnicode) Then
 
-            Return Encoding.UTF8
+            Return Encoding.Unicode
 
         End If
 
@@ -161,6 +161,15 @@ Public Class UniTextReader
 
                 If myIsAllAscii Then myIsAllAscii = False
 
+                ' Bytes from &HF0 open a four-byte sequence, which has a third continuation byte.
+                Dim myFourBytes As Boolean = myEncodingByte >= &HF0
+
+                ' A sequence that the end of the stream cuts short is not UTF-8.
+                If myBinReader.BaseStream.Length - myBinReader.BaseStream.Position < If(myFourBytes, 3, 2) Then
+                    myIsProbablyAscii = True
+                    Exit Do
+                End If
+
                 ' ReadInt16 is little-endian. For E2 82 AC the short is &HAC82, with low &H82 and
                 ' high &HAC, both continuation bytes.
                 myEncodingShort = myBinReader.ReadInt16
@@ -171,6 +180,14 @@ Public Class UniTextReader
                 If myLowByte < &H80 Or myLowByte > &HBF Or myHighByte < &H80 Or myHighByte > &HBF Then
 
                     myIsProbablyAscii = True
+
+                End If
+
+                If myFourBytes And Not myIsProbablyAscii Then
+
+                    myEncodingByte = myBinReader.ReadByte
+
+                    If myEncodingByte < &H80 Or myEncodingByte > &HBF Then myIsProbablyAscii = True
 
                 End If
 

@@ -35,8 +35,8 @@ Public Class XLSDocument
         Next
 
         'объявляем объекты System.Data.OleDb для чтения данных из файла
-        Dim sQuery As String = String.Format("SELECT * FROM [{0}]", alSheetNames(1))
-        ' The second listed table is read, not the first; a workbook listing only one throws here.
+        Dim sQuery As String = String.Format("SELECT * FROM [{0}]", alSheetNames(0))
+        ' The first listed table is read.
         Dim myCommand As OleDbCommand = New OleDbCommand(sQuery, myConnection)
         Dim daGarticeBoardPrice As OleDbDataAdapter = New OleDbDataAdapter(myCommand)
 

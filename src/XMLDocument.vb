@@ -5,7 +5,7 @@ Imports ICSharpCode.SharpZipLib.Zip
 
 ''' <summary>
 ''' KML document that reads placemarks and folders into POI trees and writes POIs back as Placemark
-''' elements. All lookups go through the kmlns prefix in xNSMgr.
+''' elements. All lookups but GetFolder's go through the kmlns prefix in xNSMgr.
 ''' </summary>
 Public Class KMLDocument
     Inherits XmlDocument
@@ -48,10 +48,13 @@ Public Class KMLDocument
             ' Init namespace object
             xNSMgr = New XmlNamespaceManager(Me.NameTable)
             ' A namespace URI cannot start at position 0 of a well-formed document, so > 0 is
-            ' enough here. Any file without the 2.0 URI is queried with the 2.1 namespace.
+            ' enough here. Any file without the 2.0 or the 2.2 URI is queried with the 2.1
+            ' namespace.
             If XML.IndexOf("http://earth.google.com/kml/2.0") > 0 Then
                 ' Add KML 2.0 namespace
                 xNSMgr.AddNamespace("kmlns", "http://earth.google.com/kml/2.0")
+            ElseIf XML.IndexOf("http://www.opengis.net/kml/2.2") > 0 Then
+                xNSMgr.AddNamespace("kmlns", "http://www.opengis.net/kml/2.2")
             Else
                 xNSMgr.AddNamespace("kmlns", "http://earth.google.com/kml/2.1")
             End If
@@ -135,10 +138,13 @@ Public Class KMLDocument
         '----------------------------------------------------------
         ' Assign variables
         Dim xNode As XmlElement
-        ' A Folder without a name element makes xNode Nothing. The resulting exception is reported
-        ' by the caller as "Cannot parse folder."
         xNode = xFolder.SelectSingleNode("kmlns:name", xNSMgr)
-        tmpFolder.Name = xNode.InnerText
+        If Not IsNothing(xNode) Then
+            tmpFolder.Name = xNode.InnerText
+        Else
+            ' A Folder without a name gets the localized placeholder text.
+            tmpFolder.Name = MainExplorer.RM.GetString("AnonymousFolderName")
+        End If
         '----------------------------------------------------------
         ' Subfolders
         For Each xSubfolder As XmlElement In xFolder.SelectNodes("kmlns:Folder", xNSMgr)
@@ -289,13 +295,14 @@ Public Class KMLDocument
         '----------------------------------------------------------
         ' Copy original KML if is possibile
         If POI.Origin = POI.OriginType.KML And Not IsNothing(POI.OriginalXML) Then
-            For Each iElement In POI.OriginalXML.ChildNodes
+            ' Only element children are copied; a comment or other node is left out.
+            For Each iElement In POI.OriginalXML.SelectNodes("*")
                 Dim mElement As XmlElement = Me.CreateElement(iElement.LocalName)
                 ' Copied children are rebuilt as elements with no namespace. A 2.0 xmlns
                 ' declaration left in their inner XML would be repeated on every child, and a 2.1
-                ' one would keep them out of the 2.0 namespace the saved file is read with, so both
-                ' are removed. Declarations for other namespaces stay.
-                mElement.InnerXml = iElement.InnerXml.Replace("xmlns=""http://earth.google.com/kml/2.0""", "").Replace("xmlns=""http://earth.google.com/kml/2.1""", "")
+                ' or 2.2 one would keep them out of the 2.0 namespace the saved file is read with,
+                ' so all three are removed. Declarations for other namespaces stay.
+                mElement.InnerXml = iElement.InnerXml.Replace("xmlns=""http://earth.google.com/kml/2.0""", "").Replace("xmlns=""http://earth.google.com/kml/2.1""", "").Replace("xmlns=""http://www.opengis.net/kml/2.2""", "")
                 tmpElement.AppendChild(mElement)
             Next
         End If
@@ -516,7 +523,9 @@ Public Class KMLDocument
                 Else
                     Literal = "'" & Folder & "'"
                 End If
-                XPath &= "kmlns:Folder[kmlns:name=" & Literal & "]"
+                ' Matched by local name: folders added by AddFolder have no namespace, and loaded
+                ' ones have the file's.
+                XPath &= "*[local-name()='Folder'][*[local-name()='name']=" & Literal & "]"
             End If
         Next
         ' The path is evaluated from the kml element, not from a Document child. It returns
@@ -618,9 +627,10 @@ Public Class KMZDocument
                     Dim aMem As New MemoryStream()
                     Dim bWriter As New BinaryWriter(aMem)
 
-                    Dim reading As Integer
+                    ' Read until Read returns 0, which an empty entry does at once.
+                    Dim reading As Integer = 1
                     Dim buffer(2047) As Byte
-                    While aMem.Length = 0 Or reading > 0
+                    While reading > 0
                         reading = ZIS.Read(buffer, 0, buffer.Length)
                         If reading > 0 Then bWriter.Write(buffer, 0, reading)
                     End While

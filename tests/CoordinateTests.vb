@@ -12,6 +12,12 @@ Public Class CoordinateTests
         Assert.Equal(-180, C.Parse("-180", CoordinateConverter.CoordinateFormat.KML, CoordinateConverter.CoordinateType.Lon))
         Assert.Equal(Double.MinValue, C.Parse("47°61'00""", CoordinateConverter.CoordinateFormat.DegMinSec, CoordinateConverter.CoordinateType.Lat))
         Assert.Equal(Double.MinValue, C.Parse("47 30", CoordinateConverter.CoordinateFormat.DegMin, CoordinateConverter.CoordinateType.Lat))
+        ' Text that is not a number gives no value, not the one parsed before; a part left blank in
+        ' the editor's mask is 0.
+        Assert.Equal(Double.MinValue, C.Parse("abc", CoordinateConverter.CoordinateFormat.KML, CoordinateConverter.CoordinateType.Lon))
+        Assert.Equal(Double.MinValue, C.Parse("N 47°30'", CoordinateConverter.CoordinateFormat.DegMin, CoordinateConverter.CoordinateType.Lat))
+        Assert.Equal(Double.MinValue, C.Parse("47°30'4x""", CoordinateConverter.CoordinateFormat.DegMinSec, CoordinateConverter.CoordinateType.Lat))
+        Assert.Equal(47.5, C.Parse("47 ° 30'   .   """, CoordinateConverter.CoordinateFormat.DegMinSec, CoordinateConverter.CoordinateType.Lat), 9)
     End Sub
 
     <Fact>

@@ -47,6 +47,21 @@ Public Class EditingTests
         CallPrivate(MX, "PasteFromClipboard")
         Assert.Equal("Source", Target.Nodes(0).Text)
         Assert.Equal(2, FolderOf(MX, Target.Nodes(0)).POIs.Count)
+
+        ' POIs copied in another window are not this window's, and its folder copy is not pasted as them.
+        Dim Other As New MainExplorer
+        Other.Show()
+        Application.DoEvents()
+        Other.ListView.Items.Add("C").Tag = NewPOI("C", 5, 6)
+        Other.ListView.Items(0).Selected = True
+        CallPrivate(Other, "CopyToClipBoard", False)
+        Assert.Contains("C", Clipboard.GetText())
+        CallPrivate(MX, "PasteFromClipboard")
+        Assert.Equal(1, FolderOf(MX, Target).POIs.Count)
+        Assert.Equal(1, Target.Nodes.Count)
+        ' Closed, the other window would remove the temporary folder that both use.
+        Other.iGOTempDir = Nothing
+        Other.Dispose()
     End Sub
 
     <Fact>

@@ -103,4 +103,18 @@ Public Class ExcelTests
         Dlg.Cancel_Button.PerformClick()
     End Sub
 
+    <Fact>
+    Public Sub WorkbookCheckShowsTheColumnsAndRowsOfAOneSheetWorkbook()
+        NewMainExplorer()
+        Dim Book As New HSSFWorkbook
+        Book.CreateSheet("Only").CreateRow(0).CreateCell(0).SetCellValue("Castle")
+        Dim FileName As String = TempFile("one.xls")
+        Using F As FileStream = File.Create(FileName)
+            Book.Write(F)
+        End Using
+        Answer("OK", "OK")
+        Call New XLSDocument().Test(FileName)
+        Assert.Equal(2, Answered.Count)
+    End Sub
+
 End Class

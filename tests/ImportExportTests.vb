@@ -22,6 +22,22 @@ Public Class ImportExportTests
         Assert.Equal(47.4989, Bridges.POIs(0).Lat, 6)
         Assert.Equal(105, Bridges.POIs(0).Alt)
         Assert.Equal("Gellért Hill", FolderOf(MX, Target.Nodes(1)).POIs(0).Name)
+        Dim Built As New KMLDocument
+        Built.AddFolder(New POIFolder With {.Name = "Sub"}, Built.AddRootFolder("Trip"), False)
+        Assert.NotNull(Built.GetFolder("Trip/Sub"))
+
+        ' KML 2.2, a folder without a name, and a comment in a placemark, exported and read back.
+        Dim Kml22 As String = TwoFolderKml.Replace("http://earth.google.com/kml/2.1", "http://www.opengis.net/kml/2.2").Replace("<name>Hills</name>", "").Replace("<Placemark><name>Gell", "<Placemark><!-- note --><name>Gell")
+        Dim Target22 As TreeNode = AddFolder(MX, "Trip 2.2", Nothing)
+        Import(MX, Target22, Write("two22.kml", Kml22))
+        Assert.Equal(MX.RM.GetString("AnonymousFolderName"), Target22.Nodes(1).Text)
+        Dim Kml As String = TempFile("out22.kml")
+        Assert.True(CallPrivate(MX, "ExportToKMLFile", CallPrivate(MX, "ParseFolderForExport", Target22), Kml))
+        Dim Back As TreeNode = AddFolder(MX, "Back", Nothing)
+        Import(MX, Back, Kml)
+        Dim All As New List(Of POI)
+        Collect(MX, Back, All)
+        Assert.Equal(47.486, All.Find(Function(P) P.Name = "Gellért Hill").Lat, 6)
     End Sub
 
     <Fact>
@@ -56,6 +72,18 @@ Public Class ImportExportTests
         ' A text file without a byte-order mark, in UTF-16, is read through UniTextReader.
         Dim Wide As POIFolder = Import(MX, Target, Write("wide.kml", TwoFolderKml.Replace("UTF-8", "UTF-16"), New Text.UnicodeEncoding(False, False)))
         Assert.Equal("Gellért Hill", Wide.POIs(0).Name)
+        ' The same with a letter beyond Latin-1, and a file in the ANSI code page ending in an accent.
+        Wide = Import(MX, Target, Write("wide2.kml", TwoFolderKml.Replace("UTF-8", "UTF-16").Replace("Gellért", "Gellért ő"), New Text.UnicodeEncoding(False, False)))
+        Assert.Equal("Gellért ő Hill", Wide.POIs(0).Name)
+        Assert.Single(Import(MX, Target, Write("ansi.csv", "19.04,47.5,Café" & vbLf, Text.Encoding.GetEncoding(28591))).POIs)
+
+        ' An archive whose KML is empty is refused.
+        Using Zip As New ZipOutputStream(File.Create(Kmz))
+            Zip.PutNextEntry(New ZipEntry("doc.kml"))
+        End Using
+        Answer("OK")
+        CallPrivate(MX, "DragDropImportFiles", New String() {Kmz}, Target)
+        Assert.Single(Answered)
     End Sub
 
     <Fact>
@@ -93,7 +121,7 @@ Public Class ImportExportTests
     <Fact>
     Public Sub TreeExportsToKmlGpxAndCsvAndReadsBack()
         Dim MX As MainExplorer = NewMainExplorer()
-        Dim Top As TreeNode = AddFolder(MX, "Top", Nothing, NewPOI("A", 19.5, 47.25, "first"))
+        Dim Top As TreeNode = AddFolder(MX, "Top", Nothing, NewPOI("A, north", 19.5, 47.25, "first, old"))
         AddFolder(MX, "Sub", Top, NewPOI("B", -3.75, -10.5))
         Dim Tree As POIFolder = CallPrivate(MX, "ParseFolderForExport", Top)
         For Each Ext As String In New String() {"kml", "gpx", "csv"}
@@ -107,7 +135,7 @@ Public Class ImportExportTests
             Dim B As POI = All.Find(Function(P) P.Name = "B")
             Assert.Equal(-3.75, B.Lon, 6)
             Assert.Equal(-10.5, B.Lat, 6)
-            Assert.Equal("first", All.Find(Function(P) P.Name = "A").Description)
+            Assert.Equal("first, old", All.Find(Function(P) P.Name = "A, north").Description)
         Next
     End Sub
 

@@ -9,6 +9,13 @@ Public Class StartTests
         Assert.Same(MX.iGODBRecBinNode, Root.Nodes(Root.Nodes.Count - 1))
         Assert.Equal(New Guid("{00000000-0000-0000-0000-000000000001}"), MX.iGODBRecBinNode.Tag)
         Assert.True(MX.TreeFolders.ContainsKey(MX.iGODBRecBinNode.Tag))
+
+        ' A stored language that names no culture leaves the default one, and the window gets the
+        ' strings that its Load reads.
+        Global.iGO_POI_Explorer.My.Settings.Language = "no-such-language"
+        Using Other As New MainExplorer
+            Assert.NotNull(Other.RM)
+        End Using
     End Sub
 
     <Fact>
