@@ -178,6 +178,10 @@ Public Class DeviceFolderBrowserDialog
             Catch ex As Exception
                 pMX.ShowError(pMX.RM.GetString("ActiveSync_Error"))
                 pSubFolders = New ArrayList
+                ' Folders listed before the error go with the placeholder, so none is listed twice.
+                Do While tNode.Nodes.Count > 1
+                    tNode.Nodes.RemoveAt(1)
+                Loop
             End Try
             ' The placeholder was added before any real child, so it is child 0. It is removed
             ' whether the load succeeded or failed.

@@ -64,7 +64,10 @@ Public Class IconSelectionDialog
             g = e.Graphics
             g.DrawRectangle(Pens.Orange, New Rectangle(1, 0, 30, 30))
             g.FillRectangle(Brushes.Yellow, New Rectangle(2, 1, 29, 29))
-            g.DrawImage(pMX.POIIcons.Images.Item(CType(sender, PictureBox).Tag), New Point(0, 0))
+            ' Each read of the image list makes a new bitmap, which is freed after drawing.
+            Using Icon As Image = pMX.POIIcons.Images.Item(CType(sender, PictureBox).Tag)
+                g.DrawImage(Icon, New Point(0, 0))
+            End Using
         End If
     End Sub
 End Class

@@ -683,6 +683,7 @@ Partial Public Class MainExplorer
             ppiGODBFolders.Add(ppiGODBRoot)
             ppiGODBDoc.Close()
         Catch ex As Exception
+            If Not IsNothing(ppiGODBDoc) Then ppiGODBDoc.Close()
             Return Nothing
         End Try
         Return ppiGODBFolders
@@ -864,6 +865,8 @@ Partial Public Class MainExplorer
             End If
         End If
 
+        ppBorderPen.Dispose()
+        ppClearPen.Dispose()
         ppGraphics.Dispose()
     End Sub
 

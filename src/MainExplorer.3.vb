@@ -317,10 +317,10 @@ Partial Public Class MainExplorer
         ProcInfo = New ProcessStartInfo(GooglePath, """" & FileName & """")
         ProcInfo.UseShellExecute = False
         Try
-            ' A failed launch is swallowed and the user sees no message.
             Process.Start(ProcInfo)
         Catch ex As Exception
-
+            ' A failed launch is reported with the viewer's path.
+            ShowError(String.Format(RM.GetString("MainExplorer_OpenFileError"), GooglePath, ex.Message))
         End Try
     End Sub
 #End Region

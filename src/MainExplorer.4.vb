@@ -770,15 +770,18 @@ Partial Public Class MainExplorer
 
         If Not IO.File.Exists(RestoreDlg.FileName) Then Exit Sub
 
+        Dim iGOFile As iGODBDocument = Nothing
         Try
-            Dim iGOFile As New iGODBDocument(RestoreDlg.FileName)
+            iGOFile = New iGODBDocument(RestoreDlg.FileName)
             If iGOFile.GetTree.Count = 0 Then
+                iGOFile.Close()
                 ShowError(RM.GetString("MainExplorer_RestoreDBInvalid"))
                 Exit Sub
             Else
                 iGOFile.Close()
             End If
         Catch ex As Exception
+            If Not IsNothing(iGOFile) Then iGOFile.Close()
             ShowError(RM.GetString("MainExplorer_RestoreDBInvalid"))
             Exit Sub
         End Try

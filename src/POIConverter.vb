@@ -170,15 +170,16 @@ Public Class POIConverter
         StartInfo.WorkingDirectory = WorkingDir
         StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         Try
-            Dim ConvertProcess As Process = Process.Start(StartInfo)
-            ' Int32.MaxValue milliseconds is about 24.8 days, so this waits for the converter to
-            ' finish.
-            ConvertProcess.WaitForExit(Int32.MaxValue)
-            ' A nonzero exit code counts as failure, and every error here ends as
-            ' POIConvertException.
-            If ConvertProcess.ExitCode <> 0 Then
-                Throw New POIConvertException
-            End If
+            Using ConvertProcess As Process = Process.Start(StartInfo)
+                ' Int32.MaxValue milliseconds is about 24.8 days, so this waits for the converter to
+                ' finish.
+                ConvertProcess.WaitForExit(Int32.MaxValue)
+                ' A nonzero exit code counts as failure, and every error here ends as
+                ' POIConvertException.
+                If ConvertProcess.ExitCode <> 0 Then
+                    Throw New POIConvertException
+                End If
+            End Using
         Catch ex As Exception
             Throw New POIConvertException
         End Try

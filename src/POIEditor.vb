@@ -505,9 +505,11 @@ Public Class POIEditor
                         End If
                         If Not IsNothing(regexMatches.Groups.Item("alt")) AndAlso IsNumeric(regexMatches.Groups.Item("alt").Value) Then
                             Coordinate = CDbl(regexMatches.Groups.Item("alt").Value)
-                            pPOI.Alt = CInt(Coordinate)
                             ' The AltitudeEditor range is -9999 to 99999. NumericUpDown throws
-                            ' when Value is set outside it.
+                            ' when Value is set outside it, so an altitude beyond it is taken as
+                            ' the nearest end.
+                            Coordinate = Math.Min(Math.Max(Coordinate, AltitudeEditor.Minimum), AltitudeEditor.Maximum)
+                            pPOI.Alt = CInt(Coordinate)
                             AltitudeEditor.Value = CDec(Coordinate)
                         End If
                     End If

@@ -44,35 +44,38 @@ Public Class UniTextReader
         Dim myTextBOM(4) As Byte
         Dim myFileStream As FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
 
-        If myFileStream.CanSeek Then
+        ' The stream is closed even when reading or guessing fails.
+        Try
+            If myFileStream.CanSeek Then
 
-            ' Files shorter than 4 bytes leave zeros in the rest of the buffer. The position is
-            ' not rewound, so GuessEncoding's sample starts at byte 4.
-            myFileStream.Read(myTextBOM, 0, 4)
+                ' Files shorter than 4 bytes leave zeros in the rest of the buffer. The position is
+                ' not rewound, so GuessEncoding's sample starts at byte 4.
+                myFileStream.Read(myTextBOM, 0, 4)
 
-            If myTextBOM(0) = &HEF And myTextBOM(1) = &HBB And myTextBOM(2) = &HBF Then
+                If myTextBOM(0) = &HEF And myTextBOM(1) = &HBB And myTextBOM(2) = &HBF Then
 
-                myTextEncoding = Encoding.UTF8
+                    myTextEncoding = Encoding.UTF8
+
+                End If
+
+                If (myTextBOM(0) = &HFF And myTextBOM(1) = &HFE Or myTextBOM(0) = &HFE And myTextBOM(1) = &HFF) Or (myTextBOM(0) = 0 And myTextBOM(1) = 0 And myTextBOM(2) = &HFE And myTextBOM(3) = &HFF) Then
+
+                    myTextEncoding = Encoding.Unicode
+
+                End If
+
+
+                If IsNothing(myTextEncoding) Then myTextEncoding = GuessEncoding(myFileStream)
+
+
+            Else
+
+                myTextEncoding = GuessEncoding(myFileStream)
 
             End If
-
-            If (myTextBOM(0) = &HFF And myTextBOM(1) = &HFE Or myTextBOM(0) = &HFE And myTextBOM(1) = &HFF) Or (myTextBOM(0) = 0 And myTextBOM(1) = 0 And myTextBOM(2) = &HFE And myTextBOM(3) = &HFF) Then
-
-                myTextEncoding = Encoding.Unicode
-
-            End If
-
-
-            If IsNothing(myTextEncoding) Then myTextEncoding = GuessEncoding(myFileStream)
-
-
-        Else
-
-            myTextEncoding = GuessEncoding(myFileStream)
-
-        End If
-
-        If Not IsNothing(myFileStream) Then myFileStream.Close()
+        Finally
+            If Not IsNothing(myFileStream) Then myFileStream.Close()
+        End Try
 
         If Not IsNothing(myTextEncoding) Then
 

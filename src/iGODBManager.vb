@@ -225,34 +225,38 @@ Public Class iGODBManager
             Exit Sub
         End If
 
-        'SIMPLE TRICK TO CLEANUP THE DATABASE
-        pDoc.CleanupDB(iGODBDocument.DBTables.Folders)
-        pDoc.CleanupDB(iGODBDocument.DBTables.POIs)
+        ' The database is closed even when a delete or insert fails.
+        Try
+            'SIMPLE TRICK TO CLEANUP THE DATABASE
+            pDoc.CleanupDB(iGODBDocument.DBTables.Folders)
+            pDoc.CleanupDB(iGODBDocument.DBTables.POIs)
 
-        ' The first folder is saved as row 1 and its POIs refer to 0. POI row IDs run across all
-        ' folders: with 2 POIs in A, B's first is 3.
-        pRowID = 1
-        pTreeRowID = 1
+            ' The first folder is saved as row 1 and its POIs refer to 0. POI row IDs run across all
+            ' folders: with 2 POIs in A, B's first is 3.
+            pRowID = 1
+            pTreeRowID = 1
 
-        pExptFoldersCollec = pMX.TreeFolders
+            pExptFoldersCollec = pMX.TreeFolders
 
-        For Each INode As TreeNode In pMX.iGODBFolderNode.Nodes
-            pFolderID = CType(INode.Tag, Guid)
-            If Not pFolderID = New Guid("{00000000-0000-0000-0000-000000000001}") Then
-                ' A node without a TreeFolders entry is skipped and uses no row ID.
-                If pExptFoldersCollec.ContainsKey(pFolderID) Then
-                    pPOIFolder = pExptFoldersCollec.Item(pFolderID)
-                    pDoc.SaveFolder(pPOIFolder, pRowID)
-                    For Each IPOI As POI In pPOIFolder.POIs
-                        pDoc.SavePOI(IPOI, pRowID - 1, pTreeRowID)
-                        pTreeRowID += 1
-                    Next
-                    pRowID += 1
+            For Each INode As TreeNode In pMX.iGODBFolderNode.Nodes
+                pFolderID = CType(INode.Tag, Guid)
+                If Not pFolderID = New Guid("{00000000-0000-0000-0000-000000000001}") Then
+                    ' A node without a TreeFolders entry is skipped and uses no row ID.
+                    If pExptFoldersCollec.ContainsKey(pFolderID) Then
+                        pPOIFolder = pExptFoldersCollec.Item(pFolderID)
+                        pDoc.SaveFolder(pPOIFolder, pRowID)
+                        For Each IPOI As POI In pPOIFolder.POIs
+                            pDoc.SavePOI(IPOI, pRowID - 1, pTreeRowID)
+                            pTreeRowID += 1
+                        Next
+                        pRowID += 1
+                    End If
                 End If
-            End If
-        Next
+            Next
 
-        pDoc.Close()
+        Finally
+            pDoc.Close()
+        End Try
 
     End Sub
 #End Region
