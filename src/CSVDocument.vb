@@ -138,8 +138,9 @@ Public Class CSVDocument
             ' Names and descriptions containing a comma are wrapped in double quotes.
             If cName.Contains(",") Then cName = Chr(34) & cName & Chr(34)
             If cDesc.Contains(",") Then cDesc = Chr(34) & cDesc & Chr(34)
-            ' Line breaks inside descriptions become spaces, so each point stays on one line.
-            cDesc = cDesc.Replace(Chr(13) & Chr(10), " ")
+            ' Line breaks inside descriptions become spaces, so each point stays on one line. A
+            ' lone CR or LF is a line break too.
+            cDesc = cDesc.Replace(Chr(13) & Chr(10), " ").Replace(Chr(13), " ").Replace(Chr(10), " ")
             ' A blank description gives the three-field form Lon,Lat,Name.
             If cDesc.Trim <> "" Then
                 pContent &= String.Format("{0},{1},{2},{3}" & Chr(13) & Chr(10), _
@@ -167,8 +168,11 @@ Public Class CSVDocument
     Public Sub Save(ByVal FileName As String)
         ' The file is overwritten if it exists. StreamWriter writes UTF-8 by default.
         Dim NewWriter As New IO.StreamWriter(FileName)
-        NewWriter.Write(pContent)
-        NewWriter.Close()
+        Try
+            NewWriter.Write(pContent)
+        Finally
+            NewWriter.Close()
+        End Try
     End Sub
 
     Public Function GetContent() As String

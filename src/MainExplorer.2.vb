@@ -217,8 +217,9 @@ Partial Public Class MainExplorer
             Try
                 IO.Directory.CreateDirectory(iGOWorkingDir)
             Catch ex As Exception
-                ' Unable to create dir in my docs; use my docs
-                iGOWorkingDir = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+                ' Unable to create dir in my docs; use my docs. The backup and sync folder names
+                ' are appended to it, so it ends with a separator too.
+                iGOWorkingDir = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\"
             End Try
         End If
 
@@ -277,7 +278,9 @@ Partial Public Class MainExplorer
 
     Private Function DetectActiveSync() As Boolean
         ' Checks if ActiveSync is present on the system
-        DetectActiveSync = Not IsNothing(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(ActiveSyncRegPath))
+        Dim ppKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(ActiveSyncRegPath)
+        DetectActiveSync = Not IsNothing(ppKey)
+        If DetectActiveSync Then ppKey.Close()
     End Function
 
 #End Region
@@ -890,6 +893,8 @@ Partial Public Class MainExplorer
             ppGraphics.DrawLine(ppBorderPen, Item.Bounds.Left, Item.Bounds.Top, Item.Bounds.Right, Item.Bounds.Top)
         End If
 
+        ppBorderPen.Dispose()
+        ppClearPen.Dispose()
         ppGraphics.Dispose()
     End Sub
 

@@ -120,5 +120,6 @@ Public Class OptionsDialog
         If dfdb.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             iGODBFolder.Text = dfdb.piGODBPath
         End If
+        dfdb.Dispose()
     End Sub
 End Class

@@ -458,6 +458,7 @@ Public Class POIEditor
             pPOI.i_Icon = SelectionDialog.IconIndex
             IconButton.Image = pMX.POIIcons.Images(pPOI.i_Icon)
         End If
+        SelectionDialog.Dispose()
     End Sub
 
 #End Region

@@ -341,7 +341,7 @@ Public Class KMLDocument
         If tmpElement.GetElementsByTagName("Point").Count > 0 Then
             pElement = tmpElement.GetElementsByTagName("Point")(0)
             If pElement.GetElementsByTagName("coordinates").Count > 0 Then
-                iElement = tmpElement.GetElementsByTagName("coordinates")(0)
+                iElement = pElement.GetElementsByTagName("coordinates")(0)
                 iElement.InnerText = POI(CoordinateConverter.CoordinateFormat.KML)
             Else
                 iElement = Me.CreateElement("coordinates")
@@ -615,8 +615,9 @@ Public Class KMZDocument
         Dim KMLData As String = ""
         Dim Stop_ As Boolean = False
 
+        Dim ZIS As ZipInputStream = Nothing
         Try
-            Dim ZIS As New ZipInputStream(File.OpenRead(FileName))
+            ZIS = New ZipInputStream(File.OpenRead(FileName))
             Dim ZE As ZipEntry
             ZE = ZIS.GetNextEntry()
             Stop_ = False
@@ -647,6 +648,9 @@ Public Class KMZDocument
         Catch ex As Exception
             ' Any zip or file error is reported only as iGOKMZException.
             Throw New iGOKMZException
+        Finally
+            ' After an error the archive is closed too; a second Close does nothing.
+            If Not IsNothing(ZIS) Then ZIS.Close()
         End Try
 
         ' If no .kml entry was found, pKML stays Nothing and GetTree returns Nothing. The archive

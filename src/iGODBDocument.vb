@@ -93,7 +93,10 @@ Public Class iGODBDocument
                     oFolders.Add([oF])
                 End While
             End If
+            ' The reader and command are let go at once, so the connection holds no open statement.
+            dr.Close()
         End If
+        cmd.Dispose()
 
         Return oFolders
     End Function
@@ -133,7 +136,9 @@ Public Class iGODBDocument
                     AddPOIToFolder(oP, Folders)
                 End While
             End If
+            dr.Close()
         End If
+        cmd.Dispose()
 
     End Sub
 
@@ -254,7 +259,9 @@ Public Class iGODBDocument
                     trk.Add(TT)
                 End While
             End If
+            dr.Close()
         End If
+        cmd.Dispose()
 
         GetTracks = trk
     End Function

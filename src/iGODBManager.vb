@@ -37,15 +37,19 @@ Public Class iGODBManager
             Exit Sub
         End If
 
-        If IsNothing(pDoc.GetTree) Then
-            Exit Sub
-        End If
+        ' The database is closed even when reading it fails.
+        Try
+            If IsNothing(pDoc.GetTree) Then
+                Exit Sub
+            End If
 
-        pPOISCollection = pDoc.GetTree
-        For Each IFolder As POIFolder In pPOISCollection
-            ImportFolder(IFolder, pMX.iGODBFolderNode)
-        Next
-        pDoc.Close()
+            pPOISCollection = pDoc.GetTree
+            For Each IFolder As POIFolder In pPOISCollection
+                ImportFolder(IFolder, pMX.iGODBFolderNode)
+            Next
+        Finally
+            pDoc.Close()
+        End Try
     End Sub
 
     Private Sub ImportFolder(ByVal Folder As POIFolder, ByVal Parent As TreeNode)
@@ -267,8 +271,11 @@ Public Class iGODBManager
         Dim pDoc As New iGODBDocument(FileName)
         Dim pPOIFolders As POIFolders
 
-        pPOIFolders = pDoc.GetTree
-        pDoc.Close()
+        Try
+            pPOIFolders = pDoc.GetTree
+        Finally
+            pDoc.Close()
+        End Try
 
         Return pPOIFolders
     End Function
@@ -280,8 +287,11 @@ Public Class iGODBManager
         Dim pDoc As New iGODBDocument(FileName)
         Dim pTracks As Tracks
 
-        pTracks = pDoc.GetTracks()
-        pDoc.Close()
+        Try
+            pTracks = pDoc.GetTracks()
+        Finally
+            pDoc.Close()
+        End Try
 
         Return pTracks
     End Function
