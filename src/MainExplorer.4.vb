@@ -774,16 +774,17 @@ Partial Public Class MainExplorer
         Try
             iGOFile = New iGODBDocument(RestoreDlg.FileName)
             If iGOFile.GetTree.Count = 0 Then
-                iGOFile.Close()
                 ShowError(RM.GetString("MainExplorer_RestoreDBInvalid"))
                 Exit Sub
             Else
                 iGOFile.Close()
             End If
         Catch ex As Exception
-            If Not IsNothing(iGOFile) Then iGOFile.Close()
             ShowError(RM.GetString("MainExplorer_RestoreDBInvalid"))
             Exit Sub
+        Finally
+            ' A refused file is closed too; Close does nothing on a closed one.
+            If Not IsNothing(iGOFile) Then iGOFile.Close()
         End Try
 
         Dim answer As Integer = MsgBox(RM.GetString("MainExplorer_RestoreDBConfirm"), MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo)

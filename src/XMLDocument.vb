@@ -643,13 +643,12 @@ Public Class KMZDocument
                 End If
                 ZE = ZIS.GetNextEntry()
             End While
-            ZIS.Close()
 
         Catch ex As Exception
             ' Any zip or file error is reported only as iGOKMZException.
             Throw New iGOKMZException
         Finally
-            ' After an error the archive is closed too; a second Close does nothing.
+            ' The archive is closed after an error too.
             If Not IsNothing(ZIS) Then ZIS.Close()
         End Try
 
