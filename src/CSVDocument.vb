@@ -32,7 +32,7 @@ Public Class CSVDocument
     End Function
 
     Private Sub LoadFromCsv(ByVal Text As String)
-        Dim CTmp As String
+        Dim LineBreak As String
         Dim cP As POI
 
         ' The invariant culture makes IsNumeric and the coordinate conversions read "." as the
@@ -42,9 +42,9 @@ Public Class CSVDocument
 
         ' CRLF is used if it appears anywhere in the text. Otherwise LF followed by CR is assumed.
         If Text.IndexOf(Chr(13) & Chr(10)) > -1 Then
-            CTmp = Chr(13) & Chr(10)
+            LineBreak = Chr(13) & Chr(10)
         Else
-            CTmp = Chr(10) & Chr(13)
+            LineBreak = Chr(10) & Chr(13)
         End If
 
         If IsNothing(currentFolder) Then
@@ -53,16 +53,16 @@ Public Class CSVDocument
             dbPOIFolders.Add(currentFolder)
         End If
 
-        Dim pArr As String
+        Dim Line As String
         Dim subArr() As String
-        For Each pArr In Text.Split(CTmp)
+        For Each Line In Text.Split(LineBreak)
             ' Lines starting with "#" are comments. Only "# Folder: " changes which folder
             ' receives the following points.
-            If Not pArr.Trim.StartsWith("#") Then
+            If Not Line.Trim.StartsWith("#") Then
                 ' A field in double quotes, as AddFolder writes a name or description holding a
                 ' comma, is read whole and without its quotes.
                 Dim subFields As New ArrayList
-                For Each subField As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(pArr, CSV_FIELD)
+                For Each subField As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(Line, CSV_FIELD)
                     subFields.Add(If(subField.Groups("q").Success, subField.Groups("q").Value, subField.Value))
                 Next
                 subArr = subFields.ToArray(GetType(String))
@@ -99,10 +99,10 @@ Public Class CSVDocument
                     If subArr.Length > 3 Then cP.Description = subArr(3).Trim
                     currentFolder.POIs.Add(cP)
                 End If
-            ElseIf pArr.TrimStart.StartsWith("# Folder: ") Then
+            ElseIf Line.TrimStart.StartsWith("# Folder: ") Then
                 currentFolder = New POIFolder
                 ' 10 is the length of "# Folder: ", and the name is the rest of the line.
-                currentFolder.Name = pArr.Substring(pArr.IndexOf("# Folder: ") + 10)
+                currentFolder.Name = Line.Substring(Line.IndexOf("# Folder: ") + 10)
                 ' Folders come back flat: every marker becomes a direct child of the first folder,
                 ' whatever the nesting was on export.
                 dbPOIFolders.Item(0).Subfolders.Add(currentFolder)

@@ -79,12 +79,12 @@ Public Class GPXDocument
 
     Public Function GetTree() As POIFolders
         Dim Folders As New POIFolders
-        Dim [oF] As New POIFolder
+        Dim Folder As New POIFolder
 
-        [oF].Name = dbFileName
-        [oF].POIs = LoadPOIs()
+        Folder.Name = dbFileName
+        Folder.POIs = LoadPOIs()
 
-        Folders.Add([oF])
+        Folders.Add(Folder)
 
         Return Folders
     End Function

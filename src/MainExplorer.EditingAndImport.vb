@@ -509,7 +509,7 @@ Partial Public Class MainExplorer
     ''' that subfolder, or Nothing for any other KML, including an empty tree.
     ''' </summary>
     Private Function IsDBKML(ByVal Tree As POIFolders) As POIFolder
-        Dim ojData As POIFolder
+        Dim Subfolder As POIFolder
         Dim iGOFolder, RootFolder As POIFolder
 
         iGOFolder = Nothing
@@ -519,9 +519,9 @@ Partial Public Class MainExplorer
 
         RootFolder = Tree.Item(0)
         If RootFolder.Name.ToLower = iGODBRootFolder.ToLower Then
-            For Each ojData In RootFolder.Subfolders
-                If ojData.Name = "{00000000-0000-0000-0000-000000000000}" Then
-                    iGOFolder = ojData
+            For Each Subfolder In RootFolder.Subfolders
+                If Subfolder.Name = "{00000000-0000-0000-0000-000000000000}" Then
+                    iGOFolder = Subfolder
                     Exit For
                 End If
             Next

@@ -20,7 +20,7 @@ Public Class OV2Document
         ' Builds the collection of POIs for this document
         '
         Dim IDByte As Byte
-        Dim NameLen, Lon, Lat As Integer
+        Dim RecordLen, Lon, Lat As Integer
         Dim BR As System.IO.BinaryReader
         Dim FS As New System.IO.FileStream(pFileName, IO.FileMode.Open, IO.FileAccess.Read)
         BR = New System.IO.BinaryReader(FS)
@@ -38,12 +38,12 @@ Public Class OV2Document
                     '
                     'Non-useful record - ignore
                     '
-                    NameLen = BR.ReadInt32()
+                    RecordLen = BR.ReadInt32()
 
                     ' The record length includes the type byte and the length field itself (5
                     ' bytes), so only the remainder is skipped.
-                    If NameLen > 5 Then
-                        BR.ReadBytes(NameLen - 5)
+                    If RecordLen > 5 Then
+                        BR.ReadBytes(RecordLen - 5)
                     End If
 
                 Case 1
@@ -54,13 +54,13 @@ Public Class OV2Document
 
                 Case 2
 
-                    NameLen = BR.ReadInt32()
+                    RecordLen = BR.ReadInt32()
                     Lon = BR.ReadInt32()
                     Lat = BR.ReadInt32()
-                    ' NameLen counts the whole record: type byte, length, Lon and Lat (1+4+4+4 =
-                    ' 13), so NameLen 20 leaves 7 name bytes.
-                    If NameLen > 13 Then
-                        NewName = System.Text.Encoding.Default.GetString(BR.ReadBytes(NameLen - 13))
+                    ' RecordLen counts the whole record: type byte, length, Lon and Lat (1+4+4+4 =
+                    ' 13), so RecordLen 20 leaves 7 name bytes.
+                    If RecordLen > 13 Then
+                        NewName = System.Text.Encoding.Default.GetString(BR.ReadBytes(RecordLen - 13))
                         ' Names are null-terminated inside the record, so everything after the
                         ' first null is dropped.
                         If NewName.IndexOf(ControlChars.NullChar) > -1 Then
@@ -79,11 +79,11 @@ Public Class OV2Document
 
                 Case 3
 
-                    NameLen = BR.ReadInt32()
+                    RecordLen = BR.ReadInt32()
                     Lon = BR.ReadInt32()
                     Lat = BR.ReadInt32()
-                    If NameLen > 13 Then
-                        NewName = System.Text.Encoding.Default.GetString(BR.ReadBytes(NameLen - 13))
+                    If RecordLen > 13 Then
+                        NewName = System.Text.Encoding.Default.GetString(BR.ReadBytes(RecordLen - 13))
                         If NewName.IndexOf(ControlChars.NullChar) > -1 Then
                             NewName = NewName.Substring(0, NewName.IndexOf(ControlChars.NullChar))
                         End If

@@ -448,7 +448,7 @@ Public Class POIEditor
 
 #Region "Icons"
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IconButton.Click
+    Private Sub IconButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IconButton.Click
         Dim SelectionDialog As IconSelectionDialog
 
         SelectionDialog = New IconSelectionDialog(pMX)

@@ -591,7 +591,7 @@ Public Class CoordinateConverter
 
     Public Function ToString(ByVal Format As CoordinateFormat, ByVal CoordType As CoordinateType, ByVal ShowLabel As Boolean) As String
         Dim strTemp As String
-        Dim pId As String
+        Dim Prefix As String
         Dim OldCulture As System.Globalization.CultureInfo
 
         ' The thread culture is set to invariant so decimals always use a dot, then restored
@@ -605,22 +605,22 @@ Public Class CoordinateConverter
             Select Case CoordType
                 Case CoordinateType.Lat
                     If pSign < 0 Then
-                        pId = MainExplorer.RM.GetString("CoordinateConverter_LatNegLabel")
+                        Prefix = MainExplorer.RM.GetString("CoordinateConverter_LatNegLabel")
                     Else
-                        pId = MainExplorer.RM.GetString("CoordinateConverter_LatPosLabel")
+                        Prefix = MainExplorer.RM.GetString("CoordinateConverter_LatPosLabel")
                     End If
                 Case Else
                     If pSign < 0 Then
-                        pId = MainExplorer.RM.GetString("CoordinateConverter_LonNegLabel")
+                        Prefix = MainExplorer.RM.GetString("CoordinateConverter_LonNegLabel")
                     Else
-                        pId = MainExplorer.RM.GetString("CoordinateConverter_LonPosLabel")
+                        Prefix = MainExplorer.RM.GetString("CoordinateConverter_LonPosLabel")
                     End If
             End Select
         Else
             If pSign > 0 Then
-                pId = ""
+                Prefix = ""
             Else
-                pId = "-"
+                Prefix = "-"
             End If
         End If
 
@@ -633,10 +633,10 @@ Public Class CoordinateConverter
             ' instead of printing as 60.
             Case CoordinateFormat.DegMin
                 Dim Units As Long = Math.Round(pDec * 6000000)
-                strTemp = String.Format("{0}{1}°{2:00.00000}'", pId, Units \ 6000000, (Units Mod 6000000) / 100000)
+                strTemp = String.Format("{0}{1}°{2:00.00000}'", Prefix, Units \ 6000000, (Units Mod 6000000) / 100000)
             Case CoordinateFormat.DegMinSec
                 Dim Units As Long = Math.Round(pDec * 3600000)
-                strTemp = String.Format("{0}{1}°{2:00}'{3:00.000}""", pId, Units \ 3600000, Units \ 60000 Mod 60, (Units Mod 60000) / 1000)
+                strTemp = String.Format("{0}{1}°{2:00}'{3:00.000}""", Prefix, Units \ 3600000, Units \ 60000 Mod 60, (Units Mod 60000) / 1000)
             Case CoordinateFormat.KML
                 strTemp = String.Format("{0:0.0000000000}", pDec * pSign)
         End Select

@@ -27,14 +27,14 @@ Public Class Track
 
     Public Sub LoadTrack(ByVal Data As Byte())
         Dim Z As New MemoryStream(Data)
-        Dim w As New BinaryReader(Z)
+        Dim r As New BinaryReader(Z)
 
         Dim nTrackpoints As Integer = Z.Length / 12
 
         For i As Integer = 0 To nTrackpoints - 1
-            Dim TimeT As Integer = w.ReadInt32
-            Dim XPos As Integer = w.ReadInt32
-            Dim YPos As Integer = w.ReadInt32
+            Dim TimeT As Integer = r.ReadInt32
+            Dim XPos As Integer = r.ReadInt32
+            Dim YPos As Integer = r.ReadInt32
 
             Dim TP As New TrackPoint
             TP.Lon = XPos / 2 ^ 23

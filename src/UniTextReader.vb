@@ -100,7 +100,7 @@ Public Class UniTextReader
         Dim myEncodingByte As Byte
         Dim myEncodingShort As Short
         Dim myIsAllAscii As Boolean
-        Dim myIsProbablyAscii As Boolean
+        Dim myIsProbablyAnsi As Boolean
 
         Dim myBytesToTest As Byte()
         ' A zero-length stream gives an empty array (upper bound -1).
@@ -136,7 +136,7 @@ Public Class UniTextReader
 
         myBinReader.BaseStream.Position = 0
         myIsAllAscii = True
-        myIsProbablyAscii = False
+        myIsProbablyAnsi = False
 
         ' Scans the whole stream from the start, not only the sample, stopping before the last
         ' byte.
@@ -156,7 +156,7 @@ Public Class UniTextReader
 
                 If myEncodingByte < &H80 Or myEncodingByte > &HBF Then
 
-                    myIsProbablyAscii = True
+                    myIsProbablyAnsi = True
 
                 End If
 
@@ -169,7 +169,7 @@ Public Class UniTextReader
 
                 ' A sequence that the end of the stream cuts short is not UTF-8.
                 If myBinReader.BaseStream.Length - myBinReader.BaseStream.Position < If(myFourBytes, 3, 2) Then
-                    myIsProbablyAscii = True
+                    myIsProbablyAnsi = True
                     Exit Do
                 End If
 
@@ -182,21 +182,21 @@ Public Class UniTextReader
 
                 If myLowByte < &H80 Or myLowByte > &HBF Or myHighByte < &H80 Or myHighByte > &HBF Then
 
-                    myIsProbablyAscii = True
+                    myIsProbablyAnsi = True
 
                 End If
 
-                If myFourBytes And Not myIsProbablyAscii Then
+                If myFourBytes And Not myIsProbablyAnsi Then
 
                     myEncodingByte = myBinReader.ReadByte
 
-                    If myEncodingByte < &H80 Or myEncodingByte > &HBF Then myIsProbablyAscii = True
+                    If myEncodingByte < &H80 Or myEncodingByte > &HBF Then myIsProbablyAnsi = True
 
                 End If
 
             End If
 
-            If myIsProbablyAscii Then Exit Do
+            If myIsProbablyAnsi Then Exit Do
 
         Loop
 
@@ -205,7 +205,7 @@ Public Class UniTextReader
 
         ' An invalid sequence gives the system ANSI code page. Only bytes below 128 give ASCII.
         ' Otherwise UTF-8.
-        If myIsProbablyAscii Then
+        If myIsProbablyAnsi Then
 
             Return Encoding.Default
 

@@ -38,12 +38,12 @@ Public Class XLSDocument
         Dim sQuery As String = String.Format("SELECT * FROM [{0}]", alSheetNames(0))
         ' The first listed table is read.
         Dim myCommand As OleDbCommand = New OleDbCommand(sQuery, myConnection)
-        Dim daGarticeBoardPrice As OleDbDataAdapter = New OleDbDataAdapter(myCommand)
+        Dim myDataAdapter As OleDbDataAdapter = New OleDbDataAdapter(myCommand)
 
         'объявляем объекты System.Data для заполнения данными считанными из файла Excel 
         Dim ds As DataSet = New DataSet(CType(alSheetNames(0), String))
         'заполняем DataSet данными считанными из файла Excel
-        daGarticeBoardPrice.Fill(ds)
+        myDataAdapter.Fill(ds)
         ' Fill always writes to the first DataSet table; the DataSet name does not choose the
         ' sheet.
         Dim tb As DataTable = ds.Tables(0)

@@ -172,7 +172,7 @@ Public Class KMLDocument
     End Function
     '-====================================================================================================-
     Public Function CreatePOIFromXML(ByVal xPOI As XmlElement) As POI
-        Dim POIlon As Double
+        Dim Coordinate As Double
         Dim CConv As New CoordinateConverter(0)
         Dim CI As Globalization.CultureInfo
         Dim tmpPOI As POI
@@ -214,15 +214,15 @@ Public Class KMLDocument
                     tmp = xNode.InnerText.Split(",")
 
                     If tmp.Length >= 2 Then
-                        POIlon = CConv.Parse(tmp(0), CoordinateConverter.CoordinateFormat.KML, CoordinateConverter.CoordinateType.Lon)
+                        Coordinate = CConv.Parse(tmp(0), CoordinateConverter.CoordinateFormat.KML, CoordinateConverter.CoordinateType.Lon)
                         ' Double.MinValue is treated as unparsable and leaves the property at its
                         ' previous value.
-                        If POIlon <> Double.MinValue Then
-                            tmpPOI.Lon = POIlon
+                        If Coordinate <> Double.MinValue Then
+                            tmpPOI.Lon = Coordinate
                         End If
-                        POIlon = CConv.Parse(tmp(1), CoordinateConverter.CoordinateFormat.KML, CoordinateConverter.CoordinateType.Lat)
-                        If POIlon <> Double.MinValue Then
-                            tmpPOI.Lat = POIlon
+                        Coordinate = CConv.Parse(tmp(1), CoordinateConverter.CoordinateFormat.KML, CoordinateConverter.CoordinateType.Lat)
+                        If Coordinate <> Double.MinValue Then
+                            tmpPOI.Lat = Coordinate
                         End If
 
                         If tmp.Length >= 3 Then
@@ -613,17 +613,17 @@ Public Class KMZDocument
         KMZFileName = FileName
 
         Dim KMLData As String = ""
-        Dim Stop_ As Boolean = False
+        Dim Found As Boolean = False
 
         Dim ZIS As ZipInputStream = Nothing
         Try
             ZIS = New ZipInputStream(File.OpenRead(FileName))
             Dim ZE As ZipEntry
             ZE = ZIS.GetNextEntry()
-            Stop_ = False
-            While Not IsNothing(ZE) And Not Stop_
+            Found = False
+            While Not IsNothing(ZE) And Not Found
                 ' The extension test is case-sensitive, and only the first matching entry is read.
-                ' Stop_ ends the scan after it.
+                ' Found ends the scan after it.
                 If Path.GetExtension(ZE.Name) = ".kml" Then
                     Dim aMem As New MemoryStream()
                     Dim bWriter As New BinaryWriter(aMem)
@@ -639,7 +639,7 @@ Public Class KMZDocument
                     KMLData = (System.Text.Encoding.UTF8.GetString(aMem.ToArray, 0, aMem.Length)).TrimStart(ChrW(&HFEFF))
 
                     bWriter.Close()
-                    Stop_ = True
+                    Found = True
                 End If
                 ZE = ZIS.GetNextEntry()
             End While
@@ -654,7 +654,7 @@ Public Class KMZDocument
 
         ' If no .kml entry was found, pKML stays Nothing and GetTree returns Nothing. The archive
         ' name without its extension names the folder for loose placemarks.
-        If Stop_ Then pKML = New KMLDocument(Path.GetFileNameWithoutExtension(FileName), KMLData)
+        If Found Then pKML = New KMLDocument(Path.GetFileNameWithoutExtension(FileName), KMLData)
 
     End Sub
 

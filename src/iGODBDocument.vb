@@ -86,11 +86,11 @@ Public Class iGODBDocument
         If Not IsNothing(dr) Then
             If dr.HasRows Then
                 While dr.Read
-                    Dim [oF] As New POIFolder
-                    [oF].Unpack(DirectCast(dr("DATA"), Byte()))
-                    [oF].i_idx_db = CInt(dr("ID"))
+                    Dim oFolder As New POIFolder
+                    oFolder.Unpack(DirectCast(dr("DATA"), Byte()))
+                    oFolder.i_idx_db = CInt(dr("ID"))
 
-                    oFolders.Add([oF])
+                    oFolders.Add(oFolder)
                 End While
             End If
             ' The reader and command are let go at once, so the connection holds no open statement.

@@ -57,17 +57,17 @@ Public Class iGODBManager
         Dim pExFolder As POIFolder
         Dim pMergeFolder As POIFolder
         Dim pDelFolder As POIFolder
-        Dim pExptFoldersCollec As Hashtable
+        Dim pTreeFolders As Hashtable
         Dim pExisted As Boolean
         Dim i As Integer
 
         pNode = SearchSubfolder(Folder.Name, Parent)
 
-        pExptFoldersCollec = pMX.TreeFolders
+        pTreeFolders = pMX.TreeFolders
 
         ' The folder keyed by this GUID collects deleted POIs. Export skips it, so those POIs are
         ' never written back.
-        pDelFolder = pExptFoldersCollec(New Guid("{00000000-0000-0000-0000-000000000001}"))
+        pDelFolder = pTreeFolders(New Guid("{00000000-0000-0000-0000-000000000001}"))
 
         If IsNothing(pNode) Then
             ' A folder deleted in the database is not created in the tree. Its POIs go straight to
@@ -139,10 +139,10 @@ Public Class iGODBManager
         Dim pAnswer As DialogResult
         Dim pIndex As Integer
         Dim pDelFolder As POIFolder
-        Dim pExptFoldersCollec As Hashtable
+        Dim pTreeFolders As Hashtable
 
-        pExptFoldersCollec = pMX.TreeFolders
-        pDelFolder = pExptFoldersCollec(New Guid("{00000000-0000-0000-0000-000000000001}"))
+        pTreeFolders = pMX.TreeFolders
+        pDelFolder = pTreeFolders(New Guid("{00000000-0000-0000-0000-000000000001}"))
 
         ' A POI is matched by its DegMinSec-formatted value, so two points that format alike count
         ' as the same POI.
@@ -220,10 +220,10 @@ Public Class iGODBManager
     Private Sub _Export(ByVal iGODbFileName As String)
         Dim pDoc As New iGODBDocument(iGODbFileName)
         Dim pFolderID As Guid
-        Dim pRowID As Integer
-        Dim pTreeRowID As Integer
+        Dim pFolderRowID As Integer
+        Dim pPOIRowID As Integer
         Dim pPOIFolder As POIFolder
-        Dim pExptFoldersCollec As Hashtable
+        Dim pTreeFolders As Hashtable
 
         If IsNothing(pDoc) Then
             Exit Sub
@@ -237,23 +237,23 @@ Public Class iGODBManager
 
             ' The first folder is saved as row 1 and its POIs refer to 0. POI row IDs run across all
             ' folders: with 2 POIs in A, B's first is 3.
-            pRowID = 1
-            pTreeRowID = 1
+            pFolderRowID = 1
+            pPOIRowID = 1
 
-            pExptFoldersCollec = pMX.TreeFolders
+            pTreeFolders = pMX.TreeFolders
 
             For Each INode As TreeNode In pMX.iGODBFolderNode.Nodes
                 pFolderID = CType(INode.Tag, Guid)
                 If Not pFolderID = New Guid("{00000000-0000-0000-0000-000000000001}") Then
                     ' A node without a TreeFolders entry is skipped and uses no row ID.
-                    If pExptFoldersCollec.ContainsKey(pFolderID) Then
-                        pPOIFolder = pExptFoldersCollec.Item(pFolderID)
-                        pDoc.SaveFolder(pPOIFolder, pRowID)
+                    If pTreeFolders.ContainsKey(pFolderID) Then
+                        pPOIFolder = pTreeFolders.Item(pFolderID)
+                        pDoc.SaveFolder(pPOIFolder, pFolderRowID)
                         For Each IPOI As POI In pPOIFolder.POIs
-                            pDoc.SavePOI(IPOI, pRowID - 1, pTreeRowID)
-                            pTreeRowID += 1
+                            pDoc.SavePOI(IPOI, pFolderRowID - 1, pPOIRowID)
+                            pPOIRowID += 1
                         Next
-                        pRowID += 1
+                        pFolderRowID += 1
                     End If
                 End If
             Next
