@@ -42,7 +42,7 @@ Partial Class POIEditor
         Me.NameLabel = New System.Windows.Forms.Label
         Me.DescriptionTextBox = New System.Windows.Forms.TextBox
         Me.DecriptionLabel = New System.Windows.Forms.Label
-        Me.GoodleEarthButton = New System.Windows.Forms.Button
+        Me.GoogleEarthButton = New System.Windows.Forms.Button
         Me.TabControl1 = New System.Windows.Forms.TabControl
         Me.StandardTabPage = New System.Windows.Forms.TabPage
         Me.IconGroupBox = New System.Windows.Forms.GroupBox
@@ -208,11 +208,11 @@ Partial Class POIEditor
         resources.ApplyResources(Me.DecriptionLabel, "DecriptionLabel")
         Me.DecriptionLabel.Name = "DecriptionLabel"
         '
-        'GoodleEarthButton
+        'GoogleEarthButton
         '
-        resources.ApplyResources(Me.GoodleEarthButton, "GoodleEarthButton")
-        Me.GoodleEarthButton.Name = "GoodleEarthButton"
-        Me.GoodleEarthButton.UseVisualStyleBackColor = True
+        resources.ApplyResources(Me.GoogleEarthButton, "GoogleEarthButton")
+        Me.GoogleEarthButton.Name = "GoogleEarthButton"
+        Me.GoogleEarthButton.UseVisualStyleBackColor = True
         '
         'TabControl1
         '
@@ -288,7 +288,7 @@ Partial Class POIEditor
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.Cancel_Button
         Me.Controls.Add(Me.TabControl1)
-        Me.Controls.Add(Me.GoodleEarthButton)
+        Me.Controls.Add(Me.GoogleEarthButton)
         Me.Controls.Add(Me.TableLayoutPanel1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
@@ -330,7 +330,7 @@ Partial Class POIEditor
     Friend WithEvents AltitudeLabel2 As System.Windows.Forms.Label
     Friend WithEvents AltitudeEditor As System.Windows.Forms.NumericUpDown
     Friend WithEvents AltLabel As System.Windows.Forms.Label
-    Friend WithEvents GoodleEarthButton As System.Windows.Forms.Button
+    Friend WithEvents GoogleEarthButton As System.Windows.Forms.Button
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents StandardTabPage As System.Windows.Forms.TabPage
     Friend WithEvents AdvancedTabPage As System.Windows.Forms.TabPage

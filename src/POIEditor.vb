@@ -88,7 +88,7 @@ Public Class POIEditor
         AltitudeEditor.Value = pPOI.Alt
 
         ' Google Earth is offered only when MainExplorer has a Google Earth path.
-        GoodleEarthButton.Visible = Not IsNothing(pMX.GooglePath)
+        GoogleEarthButton.Visible = Not IsNothing(pMX.GooglePath)
 
         ' Checked only once, at load. Later changes to the clipboard do not show or hide the
         ' button.
@@ -282,9 +282,9 @@ Public Class POIEditor
 
 #End Region
 
-#Region "Goodle Earth"
+#Region "Google Earth"
 
-    Private Sub GoodleEarthButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GoodleEarthButton.Click
+    Private Sub GoogleEarthButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GoogleEarthButton.Click
         ' OpenPOIsInGoogleEarth takes a collection, so the single POI is wrapped in one.
         Dim POIs As New POIs
 
