@@ -93,14 +93,12 @@ Public Class GPXDocument
         Dim pois As New POIs
         Dim CoordConv As New CoordinateConverter(0)
         Dim poi As POI
-        Dim InvariantCulture, TmpCulture As CultureInfo
-
-        InvariantCulture = CultureInfo.InvariantCulture
+        Dim TmpCulture As CultureInfo
 
         TmpCulture = Threading.Thread.CurrentThread.CurrentCulture
 
         'settin current culture to an invariant will help the CoordinateConverter
-        Threading.Thread.CurrentThread.CurrentCulture = InvariantCulture
+        Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
 
         For Each xe As XmlElement In xRoot.GetElementsByTagName("wpt")
             poi = New POI
@@ -221,14 +219,12 @@ Public Class GPXDocument
     ''' previous culture is restored afterwards.
     ''' </summary>
     Public Sub AddFolder(ByVal Folder As POIFolder)
-        Dim InvariantCulture, TmpCulture As CultureInfo
-
-        InvariantCulture = CultureInfo.InvariantCulture
+        Dim TmpCulture As CultureInfo
 
         TmpCulture = Threading.Thread.CurrentThread.CurrentCulture
 
         'settin current culture to an invariant will help the CoordinateConverter
-        Threading.Thread.CurrentThread.CurrentCulture = InvariantCulture
+        Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
 
         AddSubFolder(Folder, xRoot)
 

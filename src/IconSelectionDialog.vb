@@ -11,7 +11,7 @@ Public Class IconSelectionDialog
     Public IconIndex As Integer = -1
 
     Private Sub IconSelectionDialog_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        If e.KeyChar = Chr(27) Then
+        If e.KeyChar = ChrW(Keys.Escape) Then
             'User pressed "Esc" - close form
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
             Me.Close()

@@ -658,7 +658,6 @@ Partial Public Class MainExplorer
     Private Function CheckFileType(ByVal Type As String, ByVal FileName As String, Optional ByVal Content As String = Nothing) As Boolean
         Dim uContent As String
         Dim CheckWords As String
-        Dim OK As Boolean
         CheckWords = RM.GetString("FileExtensions_" + Type.ToUpper)
         ' Each FileExtensions_ resource is a '|'-delimited list, so ".kml" must appear as
         ' "|.kml|". Contains is ordinal, so the extension's case must match the list.
@@ -679,8 +678,7 @@ Partial Public Class MainExplorer
 
         If Not IsNothing(RM.GetString("FileContent_" + Type.ToUpper)) Then
             CheckWords = RM.GetString("FileContent_" + Type.ToUpper)
-            OK = uContent.ToLower.Contains(CheckWords.ToLower)
-            Return OK
+            Return uContent.ToLower.Contains(CheckWords.ToLower)
         End If
 
         Return False

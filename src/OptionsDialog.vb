@@ -1,7 +1,6 @@
 Public Class OptionsDialog
     Dim pMX As MainExplorer
     Dim Languages() As String
-    Dim Encodings() As String
     Dim NewLanguageCode As String
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click

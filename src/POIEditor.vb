@@ -476,12 +476,10 @@ Public Class POIEditor
         pPasteHandled = False
 
         If My.Computer.Clipboard.ContainsText Then
-            Dim regexOptions As RegexOptions
             Dim regexMatches As Match
             Dim regexValidator As Regex
 
-            regexOptions = RegexOptions.IgnoreCase
-            regexValidator = New Regex(pMX.RM.GetString("Regex_Coordinates"), regexOptions)
+            regexValidator = New Regex(pMX.RM.GetString("Regex_Coordinates"), RegexOptions.IgnoreCase)
 
             Dim Text As String = My.Computer.Clipboard.GetText.Trim
             If regexValidator.IsMatch(Text) Then
@@ -563,11 +561,9 @@ Public Class POIEditor
         ' Uses the same resource regex as PasteFromClipboard to decide whether pasting is worth
         ' offering.
         If My.Computer.Clipboard.ContainsText Then
-            Dim regexOptions As RegexOptions
             Dim regexValidator As Regex
 
-            regexOptions = RegexOptions.IgnoreCase
-            regexValidator = New Regex(pMX.RM.GetString("Regex_Coordinates"), regexOptions)
+            regexValidator = New Regex(pMX.RM.GetString("Regex_Coordinates"), RegexOptions.IgnoreCase)
 
             Return regexValidator.IsMatch(My.Computer.Clipboard.GetText)
         Else

@@ -289,7 +289,6 @@ End Class
         Get
             Dim LonConvert As New CoordinateConverter(Lon)
             Dim LatConvert As New CoordinateConverter(Lat)
-            Dim s As String
             Dim strFmt As String
 
             ' The KML form has no spaces after the commas. Both forms put longitude first, then
@@ -299,9 +298,7 @@ End Class
             Else
                 strFmt = "{0}, {1}, {2}"
             End If
-            s = String.Format(strFmt, LonConvert.ToString(Format, CoordinateConverter.CoordinateType.Lon, True), LatConvert.ToString(Format, CoordinateConverter.CoordinateType.Lat, True), Alt)
-
-            Return s
+            Return String.Format(strFmt, LonConvert.ToString(Format, CoordinateConverter.CoordinateType.Lon, True), LatConvert.ToString(Format, CoordinateConverter.CoordinateType.Lat, True), Alt)
         End Get
     End Property
 
@@ -802,9 +799,8 @@ Public Class CoordinateConverter
         dblDelta = (dblDelta * 60)
         pMin = Math.Truncate(dblDelta)
 
-        Dim dblDelta2 As Double = dblDelta - pMin
         pGPSMin = dblDelta
-        pSec = (dblDelta2) * 60
+        pSec = (dblDelta - pMin) * 60
     End Sub
 
     Private Sub ConvertDegToDec()

@@ -53,8 +53,7 @@ Public Class Track
     Private Function TimeT2DateTime(ByVal TimeT As Long) As DateTime
         ' There are 10^7 FILETIME ticks per second. The constant is the Unix epoch expressed as
         ' FILETIME, so a TimeT of 60 gives one minute after the epoch, in UTC.
-        Dim UnixTimeInTicks As Long = 10000000 * TimeT + 116444736000000000
-        Return DateTime.FromFileTimeUtc(UnixTimeInTicks)
+        Return DateTime.FromFileTimeUtc(10000000 * TimeT + 116444736000000000)
     End Function
 End Class
 

@@ -30,8 +30,7 @@ Public Class XLSDocument
         Dim alSheetNames As New ArrayList
 
         For Each dr As DataRow In dt.Rows
-            Dim sTName As String = CType(dr("TABLE_NAME"), String)
-            alSheetNames.Add(sTName)
+            alSheetNames.Add(CType(dr("TABLE_NAME"), String))
         Next
 
         'объявляем объекты System.Data.OleDb для чтения данных из файла

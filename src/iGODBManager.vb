@@ -55,7 +55,6 @@ Public Class iGODBManager
     Private Sub ImportFolder(ByVal Folder As POIFolder, ByVal Parent As TreeNode)
         Dim pNode As TreeNode
         Dim pExFolder As POIFolder
-        Dim pMergeFolder As POIFolder
         Dim pDelFolder As POIFolder
         Dim pTreeFolders As Hashtable
         Dim pExisted As Boolean
@@ -110,9 +109,8 @@ Public Class iGODBManager
         ' Hashtable.Add throws if Folder.ID is already a key. Subfolders are dropped because
         ' import only handles one level of folders.
         If Not pExisted And Not Folder.DeletedFlag Then
-            pMergeFolder = Folder
-            pMergeFolder.Subfolders.Clear()
-            pMX.TreeFolders.Add(Folder.ID, pMergeFolder)
+            Folder.Subfolders.Clear()
+            pMX.TreeFolders.Add(Folder.ID, Folder)
         End If
 
     End Sub
